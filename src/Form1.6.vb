@@ -1,0 +1,376 @@
+Imports System.IO
+Imports System.Drawing.Imaging
+Imports System.Drawing.Graphics
+Imports System.Drawing.Color
+Imports System.Math
+Imports System.Runtime.CompilerServices
+Imports System.Runtime.InteropServices
+Imports System.Drawing.Drawing2D
+Imports System.Drawing.Text
+Imports System.Drawing.Printing
+
+Partial Friend Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Private Sub ButtonMinus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonMinus.Click
+        On Error Resume Next
+        Dim constsize As Integer
+        If ComboBoxSize.SelectedIndex() < 4 Then
+            ' Steps the size down by four entries and never goes below index 0. For example, 6
+            ' becomes 2 and 3 becomes 0.
+            constsize = ComboBoxSize.SelectedIndex() - ComboBoxSize.SelectedIndex()
+        Else
+            constsize = ComboBoxSize.SelectedIndex() - 4
+        End If
+        ComboBoxSize.SelectedIndex() = constsize
+    End Sub
+
+    Private Sub ButtonPlus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPlus.Click
+        On Error Resume Next
+        Dim constsize As Integer
+        ' Steps the size up by four entries, capped at the last entry. With 10 items, index 5 or
+        ' higher goes to 9 and index 3 goes to 7.
+        If ComboBoxSize.SelectedIndex() > ComboBoxSize.Items.Count() - 5 Then
+            constsize = ComboBoxSize.Items.Count() - 1
+        Else
+            constsize = ComboBoxSize.SelectedIndex() + 4
+        End If
+
+        ComboBoxSize.SelectedIndex() = constsize
+
+        ' A new Graphics is taken from PictureBox0 and the box is refreshed before redrawing. The
+        ' rim is redrawn only when it has text.
+        g15 = PictureBox0.CreateGraphics()
+        PictureBox0.Refresh()
+        draw_hub()
+        If Trim(TextBox7.Text) <> "" Then
+            draw_rim()
+        End If
+
+    End Sub
+
+
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
+        On Error Resume Next
+        ' Style 1 shows OK and Cancel, and only OK clears the items.
+        If MsgBox("Are you sure you want to clear all items.  To save the entries you should click on the Save button before you clear the items.", 1) = MsgBoxResult.Ok Then
+            clear_all()
+        End If
+    End Sub
+
+
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub GroupBox3_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox3.Enter
+
+    End Sub
+
+    Private Sub Comboboxrim_selectedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxRim.SelectedIndexChanged
+        ' The rim is redrawn only when its text is not blank.
+        If Trim(TextBox7.Text) <> "" Then
+            g15 = PictureBox0.CreateGraphics()
+            PictureBox0.Refresh()
+            draw_rim()
+        End If
+    End Sub
+
+
+    Private Sub Button15_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
+        On Error Resume Next
+        Dim frm3 As Form3
+        ' The layout is finalized with 0, as for the CD save, before Form3 opens.
+        finalizeit(0)
+        frm3 = New Form3()
+        frm3.Show()
+        frm3.Activate()
+    End Sub
+
+    Private Sub CheckLockText_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckLockText.CheckedChanged, CheckLockPict.CheckedChanged
+
+        On Error Resume Next
+
+        ' This handler serves both lock boxes and reads Checked from sender late-bound. The
+        ' tooltip goes on currentimage, the item last chosen when TextBox1 got focus, not on the
+        ' box that was clicked.
+        If sender.Checked = True Then
+            ToolTip1.SetToolTip(currentimage, "Locked")
+            sender.ForeColor = Color.Red
+        Else
+            ToolTip1.SetToolTip(currentimage, "")
+            sender.ForeColor = Color.Black
+        End If
+
+    End Sub
+
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Enter
+
+        Dim choice As Boolean = True
+
+        On Error Resume Next
+
+        ' The first checked radio button in this order decides the current item. If none is
+        ' checked, the current selections stay as they were.
+        If RadioButton1.Checked = choice Then
+
+            currentitem = 1
+            currentcontrol = TextBox1
+            currentimage = PictureBox1
+
+        ElseIf RadioButton2.Checked = choice Then
+
+            currentitem = 2
+            currentcontrol = TextBox2
+            currentimage = PictureBox2
+
+        ElseIf RadioButton3.Checked = choice Then
+
+            currentitem = 3
+            currentcontrol = TextBox3
+            currentimage = PictureBox3
+
+        ElseIf RadioButton1.Checked = choice Then
+
+            currentitem = 4
+            currentcontrol = TextBox4
+            currentimage = PictureBox4
+
+
+        ElseIf RadioButton5.Checked = choice Then
+
+            currentitem = 5
+            currentcontrol = TextBox5
+            currentimage = PictureBox5
+
+        ElseIf RadioButton6.Checked = choice Then
+
+            currentitem = 6
+            currentcontrol = TextBox6
+            currentimage = PictureBox6
+
+        ElseIf RadioButton11.Checked = choice Then
+
+            ' Items 11 and 12 set only an image, so currentcontrol keeps its earlier value.
+            currentitem = 11
+            currentimage = PictureBox11
+
+        ElseIf RadioButton12.Checked = choice Then
+
+            currentitem = 12
+            currentimage = PictureBox2
+
+
+        End If
+
+
+    End Sub
+
+    Private Sub draw_hub()
+
+        On Error Resume Next
+        Dim bmpsq As Bitmap
+
+
+        Dim g13 As System.Drawing.Graphics
+        Dim srcrect1 As System.Drawing.Rectangle
+        Dim srcrect2 As System.Drawing.Rectangle
+
+        g13.Dispose()
+        bmpsq.Dispose()
+
+        Dim bh As SolidBrush = New SolidBrush(Color.FromArgb(150, Color.DarkGray))
+
+        bmpsq = New Bitmap(PictureBox_hub.Width, PictureBox_hub.Height)
+
+        PictureBox_hub.Image = bmpsq
+        g13 = System.Drawing.Graphics.FromImage(bmpsq)
+
+        ' Maps the hub box onto PictureBox0's image. Subtracting the PictureBox0 and Frame1
+        ' offsets turns form positions into image pixels, and the 6 matches the circle inset
+        ' below.
+        srcrect2 = New Rectangle(PictureBox_hub.Left - PictureBox0.Left - Frame1.Left + 6, PictureBox_hub.Top - PictureBox0.Top - Frame1.Top + 6, PictureBox_hub.Width, PictureBox_hub.Height)
+        srcrect1 = New Rectangle(0, 0, PictureBox_hub.Width, PictureBox_hub.Height)
+
+        ' The hub box covers part of the label, so the label pixels under it are copied in first
+        ' and the hub is drawn over them.
+        g13.DrawImage(PictureBox0.Image, srcrect1, srcrect2, GraphicsUnit.Pixel)
+        ' Both shapes share the centre (76, 76): 6 + 140/2 and 32 + 88/2. The hub box must be at
+        ' least 146 pixels square to show the whole circle.
+        g13.DrawEllipse(pn, 6, 6, 140, 140)
+        ' Alpha 150 of 255 leaves the copied label partly visible through the hub.
+        g13.FillEllipse(bh, 32, 32, 88, 88)
+
+    End Sub
+
+    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub HelpHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpHelp.Click
+        On Error Resume Next
+        Dim frm1 As FormHelp
+        frm1 = New FormHelp()
+        frm1.Show()
+        frm1.Activate()
+    End Sub
+
+    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        On Error Resume Next
+        Dim frm1 As Form4
+        frm1 = New Form4()
+        frm1.Show()
+        frm1.Activate()
+    End Sub
+
+    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+        MsgBox("Drive Serial Number: " & GetDriveSerial())
+
+    End Sub
+
+    Private Sub PictureBox0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox0.Click
+
+
+    End Sub
+
+
+
+    Private Sub CheckShadow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckShadow.CheckedChanged
+        Dim choice As Boolean = True
+
+
+        On Error Resume Next
+
+
+        If CheckShadow.Checked = choice Then
+            ' The shadow choice is stored in AllowDrop of the current text box.
+            currentcontrol.AllowDrop = True
+
+
+        Else
+            currentcontrol.AllowDrop = False
+        End If
+
+
+        On Error Resume Next
+
+
+        If Trim(currentcontrol.Text) <> "" Then
+            ' shortmethod is set to 1 only when the image sits above the top edge of its
+            ' container, and this handler never clears it.
+            If currentimage.Top < 0 Then
+                shortmethod = 1
+            End If
+
+            add_text()
+        End If
+    End Sub
+
+    Private Sub Button16_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
+
+        On Error Resume Next
+
+        Dim result As Integer
+        Dim strurl As String
+        Dim openme As String
+
+        strurl = "www.labelshop.example"
+
+        openme = "open"
+        ' ShellExecute returns a value above 32 on success, and 32 or less is an error code. Show
+        ' command 1 opens the window normally.
+        result = ShellExecute(0, openme, strurl, vbNullString, vbNullString, 1)
+
+        ' result provides the handle of the instance
+
+        If result > 32 Then
+            MsgBox("Now accessing LorlaTra website.  When webpage appears, please click on OK button, then click on 'Order' in the toolbar menu.  If webpage cannot be accessed connect to the Internet and go to www.labelshop.example.")
+        Else
+            MsgBox("There is no Internet connection, or cannot access website.  Please go to www.labelshop.example.")
+
+        End If
+
+
+    End Sub
+
+    Private Sub TextBox7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox7.TextChanged
+
+    End Sub
+
+    Private Sub MenuSaveCD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSaveCD.Click
+
+        On Error Resume Next
+        finalizeit(0)
+        saveit(0)
+        Createtemplate()
+
+    End Sub
+
+
+    Private Sub MenuSaveInsert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSaveInsert.Click
+
+        On Error Resume Next
+
+        If Trim(TextBox7.Text) <> "" Then
+
+            ' Style 3 offers Yes, No and Cancel, and any answer but Yes leaves without saving. The
+            ' prompt appears only when rim text exists.
+            If MsgBox("This option is for creating a file for the jewel case insert.  The rim text will be excluded.  If you prefer the insert to include the rim text, use the 'Save File for CD Printing' menu option instead.  OK to proceed?", 3) <> MsgBoxResult.Yes Then
+                Exit Sub
+            End If
+
+        End If
+
+        ' The same three steps run in the same order as the CD save, with 1 in place of 0.
+        finalizeit(1)
+        saveit(1)
+        Createtemplate()
+
+
+    End Sub
+
+End Class
+
+Module Module1
+    Public savefile As String
+    Public bmp88 As System.Drawing.Bitmap
+    Public sc As Single
+
+    Public Declare Ansi Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" ( _
+     ByVal hwnd As Integer, ByVal lpOperation As String, _
+     ByVal lpFile As String, ByVal lpParameters As String, _
+     ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+
+    Public Declare Ansi Function GetVolumeInformation Lib "kernel32" Alias "GetVolumeInformationA" ( _
+      ByVal lpRootPathName As String, _
+      ByVal lpVolumeNamebuffer As String, _
+      ByVal nVolumeNameSize As Integer, _
+      ByRef lpVolumeSerialNumber As Integer, _
+      ByRef lpMaximumComponentLength As Integer, _
+      ByVal lpFileSystemFlags As Integer, _
+      ByVal lpFileSystemNameBuffer As String, _
+      ByVal nFileSystemNameSize As Integer _
+       ) As Integer
+
+    Function GetDriveSerial()
+        Dim VolLabel As String = Space(256)
+        Dim VolSerialNum As Integer = 0
+        Dim FileSysName As String = Space(256)
+        Dim CurrentDir As String
+        Dim DriveRootPath As String
+        Dim Rc As Integer
+
+        CurrentDir = Directory.GetCurrentDirectory()
+        ' The serial is read from the volume that holds the current directory, so it changes if
+        ' the working directory is on another drive.
+        DriveRootPath = Directory.GetDirectoryRoot(CurrentDir)
+        ' Only the serial is used and the return code is ignored, so a failed call returns 0. Zero
+        ' for the flags argument passes a null pointer, so the flags are not requested.
+        Rc = GetVolumeInformation(DriveRootPath, VolLabel, _
+              256, VolSerialNum, 256, 0, FileSysName, _
+                  256)
+        ' The serial is held in a signed Integer, so values of &H80000000 and above come back
+        ' negative.
+        Return VolSerialNum
+    End Function
+End Module
