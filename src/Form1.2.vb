@@ -105,6 +105,35 @@ Partial Friend Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' After the background moved or changed, redraws every placed text insert and every picture
+    ''' insert that has a file, so each shows the background that now lies under it. The current
+    ''' item is left as it was.
+    ''' </summary>
+    Public Sub add_all()
+        On Error Resume Next
+        Dim I As Integer
+        Dim lastitem As Integer = currentitem
+        Dim Tb() As TextBox = {TextBox1, TextBox2, TextBox3, TextBox4, TextBox5, TextBox6}
+        Dim Pb() As PictureBox = {PictureBox1, PictureBox2, PictureBox3, PictureBox4, PictureBox5, PictureBox6, PictureBox11, PictureBox12}
+        lastcontrol = currentcontrol
+        lastimage = currentimage
+        For I = 0 To 7
+            currentimage = Pb(I)
+            If I < 6 Then
+                currentcontrol = Tb(I)
+                currentitem = I + 1
+                If Trim(currentcontrol.Text) <> "" And currentimage.Top >= 0 Then add_text()
+            Else
+                currentitem = I + 5
+                If currentimage.Tag <> "" Then add_pict()
+            End If
+        Next I
+        currentcontrol = lastcontrol
+        currentimage = lastimage
+        currentitem = lastitem
+    End Sub
+
     Private Sub Button8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button8.Click
         FontDialog1.Font = currentcontrol.Font
         If FontDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then

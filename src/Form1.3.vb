@@ -109,7 +109,7 @@ Partial Class Form1
                 If Bold1 = False And Italic1 = False Then F = New Font(namef, sizef * sc, FontStyle.Regular)
                 If Bold1 = ar And Italic1 = False Then F = New Font(namef, sizef * sc, FontStyle.Bold)
                 If Bold1 = False And Italic1 = ar Then F = New Font(namef, sizef * sc, FontStyle.Italic)
-                If Bold1 = ar And Italic1 = ar Then F = New Font(namef, sizef * sc, FontStyle.Bold + FontStyle.Italic)
+                If Bold1 = ar And Italic1 = ar Then F = New Font(namef, sizef * sc, FontStyle.Bold Or FontStyle.Italic)
                 If Tb.TextAlign = HorizontalAlignment.Center Then
                     SF.Alignment = StringAlignment.Center
                     ' icalgL is reused here as the horizontal anchor that the alignment in SF is

@@ -6,6 +6,499 @@ Partial Friend Class Form1
     Inherits System.Windows.Forms.Form
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        ' Start-up values: the disc frame is w pixels square at 100 pixels an inch, and the
+        ' output is sc times that (600 dpi).
+        w = 473
+        sc = 6
+        SF = New StringFormat()
+        pn = New Pen(Color.DarkGray, 2)
+        pb88 = New PictureBox()
+        ReDim arr(12, 2)
+        currentcontrol = TextBox1
+        currentimage = PictureBox1
+        currentitem = 1
+        clear_all()
+        ' clear_all turns the zoom on; it stays off until a background is open.
+        ComboBoxSize.Enabled = False
+        Label6.Enabled = False
+        ButtonMinus.Enabled = False
+        ButtonPlus.Enabled = False
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.MainMenu1 = New System.Windows.Forms.MainMenu()
+        Me.MenuFile = New System.Windows.Forms.MenuItem()
+        Me.FileOpen = New System.Windows.Forms.MenuItem()
+        Me.FileSave = New System.Windows.Forms.MenuItem()
+        Me.MenuSaveCD = New System.Windows.Forms.MenuItem()
+        Me.MenuSaveInsert = New System.Windows.Forms.MenuItem()
+        Me.MenuItem4 = New System.Windows.Forms.MenuItem()
+        Me.FileExit = New System.Windows.Forms.MenuItem()
+        Me.MenuEdit = New System.Windows.Forms.MenuItem()
+        Me.EditUndo = New System.Windows.Forms.MenuItem()
+        Me.MenuItem6 = New System.Windows.Forms.MenuItem()
+        Me.EditCut = New System.Windows.Forms.MenuItem()
+        Me.EditCopy = New System.Windows.Forms.MenuItem()
+        Me.EditPaste = New System.Windows.Forms.MenuItem()
+        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
+        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
+        Me.MenuHelp = New System.Windows.Forms.MenuItem()
+        Me.HelpHelp = New System.Windows.Forms.MenuItem()
+        Me.MenuItem7 = New System.Windows.Forms.MenuItem()
+        Me.MenuItem3 = New System.Windows.Forms.MenuItem()
+        Me.HelpAbout = New System.Windows.Forms.MenuItem()
+        Me.Frame1 = New System.Windows.Forms.Panel()
+        Me.PictureBox0 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox2 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox3 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox4 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox5 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox6 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox11 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox12 = New System.Windows.Forms.PictureBox()
+        Me.PictureBox_hub = New System.Windows.Forms.PictureBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.ComboBoxSize = New System.Windows.Forms.ComboBox()
+        Me.ButtonMinus = New System.Windows.Forms.Button()
+        Me.ButtonPlus = New System.Windows.Forms.Button()
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.RadioButton1 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton2 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton3 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton4 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton5 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton6 = New System.Windows.Forms.RadioButton()
+        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.TextBox2 = New System.Windows.Forms.TextBox()
+        Me.TextBox3 = New System.Windows.Forms.TextBox()
+        Me.TextBox4 = New System.Windows.Forms.TextBox()
+        Me.TextBox5 = New System.Windows.Forms.TextBox()
+        Me.TextBox6 = New System.Windows.Forms.TextBox()
+        Me.Button8 = New System.Windows.Forms.Button()
+        Me.Button6 = New System.Windows.Forms.Button()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Align1 = New System.Windows.Forms.ComboBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Opaque1 = New System.Windows.Forms.ComboBox()
+        Me.CheckShadow = New System.Windows.Forms.CheckBox()
+        Me.CheckLockText = New System.Windows.Forms.CheckBox()
+        Me.ButtonInsert1 = New System.Windows.Forms.Button()
+        Me.Button12 = New System.Windows.Forms.Button()
+        Me.GroupBox3 = New System.Windows.Forms.GroupBox()
+        Me.RadioButton11 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton12 = New System.Windows.Forms.RadioButton()
+        Me.ButtonPict11 = New System.Windows.Forms.Button()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.TextPictSize11 = New System.Windows.Forms.TextBox()
+        Me.Button13 = New System.Windows.Forms.Button()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Opaque11 = New System.Windows.Forms.ComboBox()
+        Me.CheckLockPict = New System.Windows.Forms.CheckBox()
+        Me.ButtonPict12 = New System.Windows.Forms.Button()
+        Me.Button11 = New System.Windows.Forms.Button()
+        Me.GroupBox4 = New System.Windows.Forms.GroupBox()
+        Me.TextBox7 = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.RimPrintTime = New System.Windows.Forms.ComboBox()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.ComboBoxRim = New System.Windows.Forms.ComboBox()
+        Me.Button4 = New System.Windows.Forms.Button()
+        Me.Button2 = New System.Windows.Forms.Button()
+        Me.Button7 = New System.Windows.Forms.Button()
+        Me.LabelLocation = New System.Windows.Forms.Label()
+        Me.Button1 = New System.Windows.Forms.Button()
+        Me.Button15 = New System.Windows.Forms.Button()
+        Me.Button10 = New System.Windows.Forms.Button()
+        Me.Button14 = New System.Windows.Forms.Button()
+        Me.Button16 = New System.Windows.Forms.Button()
+        Me.Button9 = New System.Windows.Forms.Button()
+        Me.Button3 = New System.Windows.Forms.Button()
+        Me.Button5 = New System.Windows.Forms.Button()
+        Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
+        Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
+        Me.ColorDialog1 = New System.Windows.Forms.ColorDialog()
+        Me.FontDialog1 = New System.Windows.Forms.FontDialog()
+        Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument()
+        Me.PrintDialog1 = New System.Windows.Forms.PrintDialog()
+        Me.Frame1.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        Me.GroupBox3.SuspendLayout()
+        Me.GroupBox4.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'MainMenu1
+        '
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuFile, Me.MenuEdit, Me.MenuItem1, Me.MenuHelp})
+        Me.MenuFile.Text = "&File"
+        Me.MenuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.FileOpen, Me.FileSave, Me.MenuItem4, Me.FileExit})
+        Me.FileOpen.Text = "&Open"
+        Me.FileSave.Enabled = False
+        Me.FileSave.Text = "&Save"
+        Me.FileSave.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuSaveCD, Me.MenuSaveInsert})
+        Me.MenuSaveCD.Text = "Save File for CD Printing"
+        Me.MenuSaveInsert.Text = "Save File for Jewel Case Insert"
+        Me.MenuItem4.Text = "-"
+        Me.FileExit.Text = "E&xit"
+        Me.MenuEdit.Enabled = False
+        Me.MenuEdit.Text = "&Edit"
+        Me.MenuEdit.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.EditUndo, Me.MenuItem6, Me.EditCut, Me.EditCopy, Me.EditPaste})
+        Me.EditUndo.Text = "&Undo"
+        Me.MenuItem6.Text = "-"
+        Me.EditCut.Text = "Cu&t"
+        Me.EditCopy.Text = "&Copy"
+        Me.EditPaste.Text = "&Paste"
+        Me.MenuItem1.Text = "&Shapes"
+        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2})
+        Me.MenuItem2.Text = "Create Shapes"
+        Me.MenuHelp.Text = "&Help"
+        Me.MenuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.HelpHelp, Me.MenuItem7, Me.MenuItem3, Me.HelpAbout})
+        Me.HelpHelp.Text = "&Help"
+        Me.MenuItem7.Text = "-"
+        Me.MenuItem3.Text = "Drive Serial Number"
+        Me.HelpAbout.Text = "&About"
+        '
+        'Frame1
+        '
+        Me.Frame1.BackColor = System.Drawing.Color.White
+        Me.Frame1.Controls.Add(Me.PictureBox0)
+        Me.Frame1.Location = New System.Drawing.Point(0, 0)
+        Me.Frame1.Name = "Frame1"
+        Me.Frame1.Size = New System.Drawing.Size(473, 473)
+        '
+        'PictureBox0
+        '
+        Me.PictureBox0.Location = New System.Drawing.Point(0, 0)
+        Me.PictureBox0.Name = "PictureBox0"
+        Me.PictureBox0.Size = New System.Drawing.Size(473, 473)
+        '
+        'PictureBox1 to PictureBox6, PictureBox11, PictureBox12: inserts, empty until placed
+        '
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox2.Name = "PictureBox2"
+        Me.PictureBox3.Name = "PictureBox3"
+        Me.PictureBox4.Name = "PictureBox4"
+        Me.PictureBox5.Name = "PictureBox5"
+        Me.PictureBox6.Name = "PictureBox6"
+        Me.PictureBox11.Name = "PictureBox11"
+        Me.PictureBox12.Name = "PictureBox12"
+        '
+        'PictureBox_hub
+        '
+        Me.PictureBox_hub.BackColor = System.Drawing.Color.White
+        Me.PictureBox_hub.Location = New System.Drawing.Point(160, 160)
+        Me.PictureBox_hub.Name = "PictureBox_hub"
+        Me.PictureBox_hub.Size = New System.Drawing.Size(152, 152)
+        '
+        'Label6
+        '
+        Me.Label6.Enabled = False
+        Me.Label6.Location = New System.Drawing.Point(8, 484)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(120, 16)
+        Me.Label6.Text = "Picture Size (Zoom)"
+        '
+        'ComboBoxSize
+        '
+        Me.ComboBoxSize.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBoxSize.Enabled = False
+        Me.ComboBoxSize.Location = New System.Drawing.Point(130, 480)
+        Me.ComboBoxSize.Name = "ComboBoxSize"
+        Me.ComboBoxSize.Size = New System.Drawing.Size(64, 21)
+        '
+        'ButtonMinus
+        '
+        Me.ButtonMinus.Enabled = False
+        Me.ButtonMinus.Location = New System.Drawing.Point(198, 479)
+        Me.ButtonMinus.Name = "ButtonMinus"
+        Me.ButtonMinus.Size = New System.Drawing.Size(24, 23)
+        Me.ButtonMinus.Text = "-"
+        '
+        'ButtonPlus
+        '
+        Me.ButtonPlus.Enabled = False
+        Me.ButtonPlus.Location = New System.Drawing.Point(224, 479)
+        Me.ButtonPlus.Name = "ButtonPlus"
+        Me.ButtonPlus.Size = New System.Drawing.Size(24, 23)
+        Me.ButtonPlus.Text = "+"
+        '
+        'CheckBox1
+        '
+        Me.CheckBox1.Enabled = False
+        Me.CheckBox1.Location = New System.Drawing.Point(260, 481)
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Size = New System.Drawing.Size(80, 20)
+        Me.CheckBox1.Text = "Locked"
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.AddRange(New System.Windows.Forms.Control() {Me.RadioButton1, Me.RadioButton2, Me.RadioButton3, Me.RadioButton4, Me.RadioButton5, Me.RadioButton6, Me.TextBox1, Me.TextBox2, Me.TextBox3, Me.TextBox4, Me.TextBox5, Me.TextBox6, Me.Button8, Me.Button6, Me.Label1, Me.Align1, Me.Label2, Me.Opaque1, Me.CheckShadow, Me.CheckLockText, Me.ButtonInsert1, Me.Button12})
+        Me.GroupBox1.Enabled = False
+        Me.GroupBox1.Location = New System.Drawing.Point(484, 0)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(366, 236)
+        Me.GroupBox1.Text = "Text Inserts"
+        Me.RadioButton1.Location = New System.Drawing.Point(8, 16)
+        Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton1.Size = New System.Drawing.Size(112, 20)
+        Me.RadioButton1.Text = "Text Insert 1"
+        Me.RadioButton2.Location = New System.Drawing.Point(124, 16)
+        Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(112, 20)
+        Me.RadioButton2.Text = "Text Insert 2"
+        Me.RadioButton3.Location = New System.Drawing.Point(240, 16)
+        Me.RadioButton3.Name = "RadioButton3"
+        Me.RadioButton3.Size = New System.Drawing.Size(112, 20)
+        Me.RadioButton3.Text = "Text Insert 3"
+        Me.RadioButton4.Location = New System.Drawing.Point(8, 38)
+        Me.RadioButton4.Name = "RadioButton4"
+        Me.RadioButton4.Size = New System.Drawing.Size(112, 20)
+        Me.RadioButton4.Text = "Text Insert 4"
+        Me.RadioButton5.Location = New System.Drawing.Point(124, 38)
+        Me.RadioButton5.Name = "RadioButton5"
+        Me.RadioButton5.Size = New System.Drawing.Size(112, 20)
+        Me.RadioButton5.Text = "Text Insert 5"
+        Me.RadioButton6.Location = New System.Drawing.Point(240, 38)
+        Me.RadioButton6.Name = "RadioButton6"
+        Me.RadioButton6.Size = New System.Drawing.Size(112, 20)
+        Me.RadioButton6.Text = "Text Insert 6"
+        '
+        'TextBox1 to TextBox6: stacked in one place, the selected one is brought to front
+        '
+        For Each tb As System.Windows.Forms.TextBox In New System.Windows.Forms.TextBox() {Me.TextBox1, Me.TextBox2, Me.TextBox3, Me.TextBox4, Me.TextBox5, Me.TextBox6}
+            tb.AcceptsReturn = True
+            tb.Location = New System.Drawing.Point(8, 62)
+            tb.Multiline = True
+            tb.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+            tb.Size = New System.Drawing.Size(350, 72)
+        Next
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox2.Name = "TextBox2"
+        Me.TextBox3.Name = "TextBox3"
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox5.Name = "TextBox5"
+        Me.TextBox6.Name = "TextBox6"
+        Me.Button8.Location = New System.Drawing.Point(8, 140)
+        Me.Button8.Name = "Button8"
+        Me.Button8.Size = New System.Drawing.Size(70, 24)
+        Me.Button8.Text = "Font"
+        Me.Button6.Location = New System.Drawing.Point(82, 140)
+        Me.Button6.Name = "Button6"
+        Me.Button6.Size = New System.Drawing.Size(70, 24)
+        Me.Button6.Text = "Color"
+        Me.Label1.Location = New System.Drawing.Point(164, 144)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(64, 16)
+        Me.Label1.Text = "Alignment"
+        Me.Align1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Align1.Items.AddRange(New Object() {"Left", "Right", "Center"})
+        Me.Align1.Location = New System.Drawing.Point(232, 141)
+        Me.Align1.Name = "Align1"
+        Me.Align1.Size = New System.Drawing.Size(90, 21)
+        Me.Label2.Location = New System.Drawing.Point(8, 174)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(50, 16)
+        Me.Label2.Text = "Opacity"
+        Me.Opaque1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Opaque1.Items.AddRange(New Object() {"100%", "90%", "80%", "70%", "60%", "50%", "40%", "30%", "20%", "10%"})
+        Me.Opaque1.Location = New System.Drawing.Point(62, 171)
+        Me.Opaque1.Name = "Opaque1"
+        Me.Opaque1.Size = New System.Drawing.Size(70, 21)
+        Me.CheckShadow.Location = New System.Drawing.Point(148, 172)
+        Me.CheckShadow.Name = "CheckShadow"
+        Me.CheckShadow.Size = New System.Drawing.Size(76, 20)
+        Me.CheckShadow.Text = "Shadow"
+        Me.CheckLockText.Location = New System.Drawing.Point(232, 172)
+        Me.CheckLockText.Name = "CheckLockText"
+        Me.CheckLockText.Size = New System.Drawing.Size(76, 20)
+        Me.CheckLockText.Text = "Lock"
+        Me.ButtonInsert1.Enabled = False
+        Me.ButtonInsert1.Location = New System.Drawing.Point(8, 202)
+        Me.ButtonInsert1.Name = "ButtonInsert1"
+        Me.ButtonInsert1.Size = New System.Drawing.Size(110, 26)
+        Me.ButtonInsert1.Text = "Insert/Update"
+        Me.Button12.Location = New System.Drawing.Point(124, 202)
+        Me.Button12.Name = "Button12"
+        Me.Button12.Size = New System.Drawing.Size(80, 26)
+        Me.Button12.Text = "Delete"
+        '
+        'GroupBox3
+        '
+        Me.GroupBox3.Controls.AddRange(New System.Windows.Forms.Control() {Me.RadioButton11, Me.RadioButton12, Me.ButtonPict11, Me.Label3, Me.TextPictSize11, Me.Button13, Me.Label4, Me.Opaque11, Me.CheckLockPict, Me.ButtonPict12, Me.Button11})
+        Me.GroupBox3.Enabled = False
+        Me.GroupBox3.Location = New System.Drawing.Point(484, 240)
+        Me.GroupBox3.Name = "GroupBox3"
+        Me.GroupBox3.Size = New System.Drawing.Size(366, 132)
+        Me.GroupBox3.Text = "Graphics Inserts"
+        Me.RadioButton11.Location = New System.Drawing.Point(8, 16)
+        Me.RadioButton11.Name = "RadioButton11"
+        Me.RadioButton11.Size = New System.Drawing.Size(112, 20)
+        Me.RadioButton11.Text = "Graphics 1"
+        Me.RadioButton12.Location = New System.Drawing.Point(124, 16)
+        Me.RadioButton12.Name = "RadioButton12"
+        Me.RadioButton12.Size = New System.Drawing.Size(112, 20)
+        Me.RadioButton12.Text = "Graphics 2"
+        Me.ButtonPict11.Location = New System.Drawing.Point(8, 40)
+        Me.ButtonPict11.Name = "ButtonPict11"
+        Me.ButtonPict11.Size = New System.Drawing.Size(90, 24)
+        Me.ButtonPict11.Text = "Select File"
+        Me.Label3.Location = New System.Drawing.Point(108, 44)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(32, 16)
+        Me.Label3.Text = "Size"
+        Me.TextPictSize11.Location = New System.Drawing.Point(142, 41)
+        Me.TextPictSize11.Name = "TextPictSize11"
+        Me.TextPictSize11.Size = New System.Drawing.Size(64, 20)
+        Me.Button13.Location = New System.Drawing.Point(210, 40)
+        Me.Button13.Name = "Button13"
+        Me.Button13.Size = New System.Drawing.Size(40, 24)
+        Me.Button13.Text = "OK"
+        Me.Label4.Location = New System.Drawing.Point(8, 74)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(82, 16)
+        Me.Label4.Text = "Transparency"
+        Me.Opaque11.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Opaque11.Items.AddRange(New Object() {"Transparent:White", "Transparent:Black", "Transparent:Red", "Transparent:Blue", "Opaque"})
+        Me.Opaque11.Location = New System.Drawing.Point(92, 71)
+        Me.Opaque11.Name = "Opaque11"
+        Me.Opaque11.Size = New System.Drawing.Size(130, 21)
+        Me.CheckLockPict.Location = New System.Drawing.Point(232, 72)
+        Me.CheckLockPict.Name = "CheckLockPict"
+        Me.CheckLockPict.Size = New System.Drawing.Size(76, 20)
+        Me.CheckLockPict.Text = "Lock"
+        Me.ButtonPict12.Location = New System.Drawing.Point(8, 100)
+        Me.ButtonPict12.Name = "ButtonPict12"
+        Me.ButtonPict12.Size = New System.Drawing.Size(110, 26)
+        Me.ButtonPict12.Text = "Insert/Update"
+        Me.Button11.Location = New System.Drawing.Point(124, 100)
+        Me.Button11.Name = "Button11"
+        Me.Button11.Size = New System.Drawing.Size(80, 26)
+        Me.Button11.Text = "Delete"
+        '
+        'GroupBox4
+        '
+        Me.GroupBox4.Controls.AddRange(New System.Windows.Forms.Control() {Me.TextBox7, Me.Label5, Me.RimPrintTime, Me.Label7, Me.ComboBoxRim, Me.Button4, Me.Button2})
+        Me.GroupBox4.Enabled = False
+        Me.GroupBox4.Location = New System.Drawing.Point(484, 376)
+        Me.GroupBox4.Name = "GroupBox4"
+        Me.GroupBox4.Size = New System.Drawing.Size(366, 106)
+        Me.GroupBox4.Text = "Rim Text"
+        Me.TextBox7.Location = New System.Drawing.Point(8, 18)
+        Me.TextBox7.Name = "TextBox7"
+        Me.TextBox7.Size = New System.Drawing.Size(350, 20)
+        Me.Label5.Location = New System.Drawing.Point(8, 48)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(96, 16)
+        Me.Label5.Text = "Position (Clock)"
+        Me.RimPrintTime.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.RimPrintTime.Items.AddRange(New Object() {"9:00", "10:00", "11:00", "12:00", "1:00", "2:00", "3:00", "4:00", "5:00", "6:00", "7:00", "8:00", "-9:00", "-10:00", "-11:00", "-12:00", "-1:00", "-2:00", "-3:00", "-4:00", "-5:00", "-6:00", "-7:00", "-8:00"})
+        Me.RimPrintTime.Location = New System.Drawing.Point(106, 45)
+        Me.RimPrintTime.Name = "RimPrintTime"
+        Me.RimPrintTime.Size = New System.Drawing.Size(70, 21)
+        Me.Label7.Location = New System.Drawing.Point(190, 48)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(40, 16)
+        Me.Label7.Text = "Color"
+        Me.ComboBoxRim.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBoxRim.Items.AddRange(New Object() {"Black", "White", "Gray"})
+        Me.ComboBoxRim.Location = New System.Drawing.Point(232, 45)
+        Me.ComboBoxRim.Name = "ComboBoxRim"
+        Me.ComboBoxRim.Size = New System.Drawing.Size(80, 21)
+        Me.Button4.Enabled = False
+        Me.Button4.Location = New System.Drawing.Point(8, 74)
+        Me.Button4.Name = "Button4"
+        Me.Button4.Size = New System.Drawing.Size(110, 26)
+        Me.Button4.Text = "Insert/Update"
+        Me.Button2.Location = New System.Drawing.Point(124, 74)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(80, 26)
+        Me.Button2.Text = "Redraw"
+        '
+        'Buttons on the right
+        '
+        Me.Button7.Location = New System.Drawing.Point(860, 8)
+        Me.Button7.Name = "Button7"
+        Me.Button7.Size = New System.Drawing.Size(120, 28)
+        Me.Button7.Text = "Open File"
+        Me.LabelLocation.Location = New System.Drawing.Point(860, 40)
+        Me.LabelLocation.Name = "LabelLocation"
+        Me.LabelLocation.Size = New System.Drawing.Size(120, 16)
+        Me.Button1.Enabled = False
+        Me.Button1.Location = New System.Drawing.Point(860, 64)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(120, 28)
+        Me.Button1.Text = "Save"
+        Me.Button15.Enabled = False
+        Me.Button15.Location = New System.Drawing.Point(860, 98)
+        Me.Button15.Name = "Button15"
+        Me.Button15.Size = New System.Drawing.Size(120, 28)
+        Me.Button15.Text = "Preview"
+        Me.Button10.Enabled = False
+        Me.Button10.Location = New System.Drawing.Point(860, 132)
+        Me.Button10.Name = "Button10"
+        Me.Button10.Size = New System.Drawing.Size(120, 28)
+        Me.Button10.Text = "Test Print"
+        Me.Button14.Enabled = False
+        Me.Button14.Location = New System.Drawing.Point(860, 166)
+        Me.Button14.Name = "Button14"
+        Me.Button14.Size = New System.Drawing.Size(120, 28)
+        Me.Button14.Text = "Clear"
+        Me.Button16.Location = New System.Drawing.Point(860, 200)
+        Me.Button16.Name = "Button16"
+        Me.Button16.Size = New System.Drawing.Size(120, 28)
+        Me.Button16.Text = "Send Order"
+        Me.Button9.Location = New System.Drawing.Point(860, 234)
+        Me.Button9.Name = "Button9"
+        Me.Button9.Size = New System.Drawing.Size(120, 28)
+        Me.Button9.Text = "Help"
+        Me.Button3.Enabled = False
+        Me.Button3.Location = New System.Drawing.Point(860, 268)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(120, 28)
+        Me.Button3.Text = "Exit"
+        Me.Button5.Name = "Button5"
+        Me.Button5.Visible = False
+        '
+        'Form1
+        '
+        Me.ClientSize = New System.Drawing.Size(990, 510)
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.PictureBox1, Me.PictureBox2, Me.PictureBox3, Me.PictureBox4, Me.PictureBox5, Me.PictureBox6, Me.PictureBox12, Me.PictureBox11, Me.PictureBox_hub, Me.Frame1, Me.Label6, Me.ComboBoxSize, Me.ButtonMinus, Me.ButtonPlus, Me.CheckBox1, Me.GroupBox1, Me.GroupBox3, Me.GroupBox4, Me.Button7, Me.LabelLocation, Me.Button1, Me.Button15, Me.Button10, Me.Button14, Me.Button16, Me.Button9, Me.Button3, Me.Button5})
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.MaximizeBox = False
+        Me.Menu = Me.MainMenu1
+        Me.Name = "Form1"
+        Me.Text = "LorlaTra"
+        Me.Frame1.ResumeLayout(False)
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox3.ResumeLayout(False)
+        Me.GroupBox4.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+
 #End Region
 
     ''' <summary>
@@ -463,17 +956,16 @@ Partial Friend Class Form1
     Private Sub ButtonInsert1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonInsert1.Click
         On Error Resume Next
         If Trim(currentcontrol.Text) = "" Then Exit Sub
-        ' A negative Top means the current picture slot is unused, which sets shortmethod before
-        ' add_text.
-        If currentimage.Top < 0 Then shortmethod = 1
+        ' A picture slot not yet used (negative Top) is placed by add_text, over the background.
         add_text()
     End Sub
 
     Private Sub printdocument1_printpage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         On Error Resume Next
-        ' DrawImage at a point uses the image's own resolution, so the DPI set before printing
-        ' fixes the printed size. At 100 DPI a 500-pixel image spans 5 inches.
-        e.Graphics.DrawImage(pb88.Image, 0, 0)
+        ' The label is drawn at the size its DPI gives, in the page's hundredths of an inch, so the
+        ' DPI set before printing fixes the printed size: at 600 DPI a 2834-pixel image spans 4.72
+        ' inches. (DrawImage at a point alone would ignore the DPI under Mono.)
+        e.Graphics.DrawImage(pb88.Image, 0, 0, pb88.Image.Width / pb88.Image.HorizontalResolution * 100, pb88.Image.Height / pb88.Image.VerticalResolution * 100)
         ' The label always prints as a single page.
         e.HasMorePages = False
     End Sub

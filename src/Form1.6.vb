@@ -130,7 +130,7 @@ Partial Friend Class Form1
             currentcontrol = TextBox3
             currentimage = PictureBox3
 
-        ElseIf RadioButton1.Checked = choice Then
+        ElseIf RadioButton4.Checked = choice Then
 
             currentitem = 4
             currentcontrol = TextBox4
@@ -158,7 +158,7 @@ Partial Friend Class Form1
         ElseIf RadioButton12.Checked = choice Then
 
             currentitem = 12
-            currentimage = PictureBox2
+            currentimage = PictureBox12
 
 
         End If
@@ -187,9 +187,8 @@ Partial Friend Class Form1
         g13 = System.Drawing.Graphics.FromImage(bmpsq)
 
         ' Maps the hub box onto PictureBox0's image. Subtracting the PictureBox0 and Frame1
-        ' offsets turns form positions into image pixels, and the 6 matches the circle inset
-        ' below.
-        srcrect2 = New Rectangle(PictureBox_hub.Left - PictureBox0.Left - Frame1.Left + 6, PictureBox_hub.Top - PictureBox0.Top - Frame1.Top + 6, PictureBox_hub.Width, PictureBox_hub.Height)
+        ' offsets turns form positions into image pixels.
+        srcrect2 = New Rectangle(PictureBox_hub.Left - PictureBox0.Left - Frame1.Left, PictureBox_hub.Top - PictureBox0.Top - Frame1.Top, PictureBox_hub.Width, PictureBox_hub.Height)
         srcrect1 = New Rectangle(0, 0, PictureBox_hub.Width, PictureBox_hub.Height)
 
         ' The hub box covers part of the label, so the label pixels under it are copied in first
@@ -234,6 +233,66 @@ Partial Friend Class Form1
     End Sub
 
 
+
+    ''' <summary>
+    ''' A press on an insert selects it as its radio button does, and starts a move unless the insert
+    ''' is locked.
+    ''' </summary>
+    Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown, PictureBox2.MouseDown, PictureBox3.MouseDown, PictureBox4.MouseDown, PictureBox5.MouseDown, PictureBox6.MouseDown, PictureBox11.MouseDown, PictureBox12.MouseDown
+        On Error Resume Next
+        Dim rb As RadioButton = Me.Controls.Find(sender.Name.Replace("PictureBox", "RadioButton"), True)(0)
+        rb.Checked = True
+        RadioButton1_CheckedChanged(rb, e)
+        If ToolTip1.GetToolTip(sender) = "Locked" Then Exit Sub
+        blnMoving = True
+        MouseDownX = e.X
+        MouseDownY = e.Y
+    End Sub
+
+    Private Sub PictureBox0_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox0.MouseDown
+        ' The background is not panned while its size and place are Locked.
+        If CheckBox1.Checked Then Exit Sub
+        blnMoving = True
+        MouseDownX = e.X
+        MouseDownY = e.Y
+    End Sub
+
+    ''' <summary>
+    ''' While the button is held the box follows the pointer. The background keeps the disc square
+    ''' covered: its Left and Top stay between w less its size and 0.
+    ''' </summary>
+    Private Sub PictureBox0_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox0.MouseMove, PictureBox1.MouseMove, PictureBox2.MouseMove, PictureBox3.MouseMove, PictureBox4.MouseMove, PictureBox5.MouseMove, PictureBox6.MouseMove, PictureBox11.MouseMove, PictureBox12.MouseMove
+        If Not blnMoving Then Exit Sub
+        If sender Is PictureBox0 Then
+            PictureBox0.Left = Math.Min(0, Math.Max(w - PictureBox0.Width, PictureBox0.Left + e.X - MouseDownX))
+            PictureBox0.Top = Math.Min(0, Math.Max(w - PictureBox0.Height, PictureBox0.Top + e.Y - MouseDownY))
+        Else
+            sender.Left += e.X - MouseDownX
+            sender.Top += e.Y - MouseDownY
+            LabelLocation.Text = sender.Left & "  " & sender.Top
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' On release the moved insert is redrawn over the background where it now stands; a moved
+    ''' background gets the hub, the inserts and the rim drawn again.
+    ''' </summary>
+    Private Sub PictureBox0_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox0.MouseUp, PictureBox1.MouseUp, PictureBox2.MouseUp, PictureBox3.MouseUp, PictureBox4.MouseUp, PictureBox5.MouseUp, PictureBox6.MouseUp, PictureBox11.MouseUp, PictureBox12.MouseUp
+        On Error Resume Next
+        If Not blnMoving Then Exit Sub
+        blnMoving = False
+        If sender Is PictureBox0 Then
+            g15 = PictureBox0.CreateGraphics()
+            PictureBox0.Refresh()
+            draw_hub()
+            add_all()
+            If Trim(TextBox7.Text) <> "" Then draw_rim()
+        ElseIf currentitem < 7 Then
+            add_text()
+        Else
+            add_pict()
+        End If
+    End Sub
 
     Private Sub CheckShadow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckShadow.CheckedChanged
         Dim choice As Boolean = True

@@ -1,0 +1,39 @@
+/*
+ * Stand-in for Windows' shell32.dll, built as libshell32.so beside LorlaTra.exe, where Mono finds it.
+ * Only ShellExecuteA, as Module1 declares it: "open" hands the file or address to xdg-open, "print"
+ * hands the file to lp (the CUPS queue of stubs/printer.sh). It waits for that command and returns
+ * 42 (above 32) when it succeeded; 2 when there is no file, 31 when the verb is unknown or the
+ * command could not start or failed, as Windows reports such failures.
+ */
+#include <string.h>
+#include <sys/wait.h>
+#include <unistd.h>
+
+int ShellExecuteA(int hwnd, const char *operation, const char *file, const char *parameters,
+                  const char *directory, int show)
+{
+    char *argv[3];
+    int status;
+    pid_t pid;
+
+    if (file == NULL || *file == '\0')
+        return 2;
+    if (operation == NULL || strcmp(operation, "open") == 0)
+        argv[0] = "xdg-open";
+    else if (strcmp(operation, "print") == 0)
+        argv[0] = "lp";
+    else
+        return 31;
+    argv[1] = (char *)file;
+    argv[2] = NULL;
+    pid = fork();
+    if (pid < 0)
+        return 31;
+    if (pid == 0) {
+        execvp(argv[0], argv);
+        _exit(127);
+    }
+    if (waitpid(pid, &status, 0) < 0)
+        return 31;
+    return WIFEXITED(status) && WEXITSTATUS(status) == 0 ? 42 : 31;
+}
