@@ -1,8 +1,9 @@
 ''' <summary>
 ''' Shapes window. Draws a line, a rectangle area, a box, an ellipse area or an ellipse of the given
 ''' size in inches, or a solid or gradient background colour, shows it and saves it as a picture
-''' file. Shapes are drawn at sc * 100 dpi, so a picture insert shows them at their size in inches; a
-''' background is the w * sc square that openfile2 takes as fitted to the disc.
+''' file. Shapes are drawn at 100 dpi, the main window's screen scale, which a picture insert shows
+''' at their size in inches (a BMP read back under Mono has no resolution, and pict_update takes it
+''' as 100 dpi); a background is the w * sc square at sc * 100 dpi that openfile2 takes as fitted.
 ''' </summary>
 Public Class Form4
     Friend shape As Bitmap
@@ -29,13 +30,14 @@ Public Class Form4
     ''' OK Create: draws the chosen shape in a new bitmap and shows it.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim dpi As Integer = sc * 100
+        Dim dpi As Integer = 100
         ' The thickness is counted in hundredths of an inch.
-        Dim t As Single = Val(ComboBox2.Text) * sc
+        Dim t As Single = Val(ComboBox2.Text)
         Dim pen As New Pen(shapecolor, t)
         Dim G As Graphics
         Dim bw, bh As Integer
         If ComboBox1.SelectedIndex >= 5 Then
+            dpi = sc * 100
             bw = 473 * sc
             bh = bw
         Else
