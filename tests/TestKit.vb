@@ -88,6 +88,7 @@ Friend Class Dialogs
     Implements IDisposable
     Friend ReadOnly Said As New List(Of String)
     Private ReadOnly answers As Queue(Of String)
+    Private ReadOnly answered As New HashSet(Of Form)
     Private WithEvents clock As New Timer With {.Interval = 100}
 
     Friend Sub New(ByVal ParamArray answers() As String)
@@ -96,17 +97,19 @@ Friend Class Dialogs
     End Sub
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles clock.Tick
-        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal And d.Visible).ToArray()
+        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal And d.Visible And Not answered.Contains(d)).ToArray()
+            answered.Add(dialog)
             Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If message IsNot Nothing Then Said.Add(message.GetValue(dialog))
             If answers.Count = 0 Then
-                dialog.Close()
+                dialog.BeginInvoke(New MethodInvoker(AddressOf dialog.Close))
                 Continue For
             End If
             Dim words() As String = answers.Dequeue().Split("|"c)
             Dim controls As IEnumerable(Of Control) = Inside(dialog)
             If words.Length > 1 Then controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = words(1)
-            controls.OfType(Of Button)().First(Function(b) b.Text = words(0)).PerformClick()
+            ' Pressed after this tick ends: a dialog that the press opens gets its answer too.
+            dialog.BeginInvoke(New MethodInvoker(AddressOf controls.OfType(Of Button)().First(Function(b) b.Text = words(0)).PerformClick))
         Next
     End Sub
 
