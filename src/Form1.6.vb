@@ -338,7 +338,8 @@ Partial Friend Class Form1
         openme = "open"
         ' ShellExecute returns a value above 32 on success, and 32 or less is an error code. Show
         ' command 1 opens the window normally.
-        result = ShellExecute(0, openme, strurl, vbNullString, vbNullString, 1)
+        ' Empty strings rather than vbNullString: Mono cannot copy a null String back from a Declare.
+        result = ShellExecute(0, openme, strurl, "", "", 1)
 
         ' result provides the handle of the instance
 

@@ -440,13 +440,14 @@ Public Class FormHelp
         DocFilename = Application.StartupPath & "\LorlaTra.rtf"
 
         ' Print
-        rtn = ShellExecute(0&, "print", DocFilename, vbNullString, vbNullString, SW_SHOW)
+        ' Empty strings rather than vbNullString: Mono cannot copy a null String back from a Declare.
+        rtn = ShellExecute(0&, "print", DocFilename, "", "", SW_SHOW)
 
         ' Open
         If rtn < 33 Then
             ' ShellExecute returns a value above 32 on success and 32 or less on failure, so when
             ' this runs the print attempt has failed.
-            rtn = ShellExecute(0&, "open", DocFilename, vbNullString, vbNullString, SW_SHOW)
+            rtn = ShellExecute(0&, "open", DocFilename, "", "", SW_SHOW)
             If rtn > 32 Then
                 ' This form is TopMost, so it is sent back to let the opened document come in
                 ' front of it.

@@ -5,6 +5,7 @@
  * 42 (above 32) when it succeeded; 2 when there is no file, 31 when the verb is unknown or the
  * command could not start or failed, as Windows reports such failures.
  */
+#include <errno.h>
 #include <string.h>
 #include <sys/wait.h>
 #include <unistd.h>
@@ -33,7 +34,9 @@ int ShellExecuteA(int hwnd, const char *operation, const char *file, const char 
         execvp(argv[0], argv);
         _exit(127);
     }
-    if (waitpid(pid, &status, 0) < 0)
-        return 31;
+    /* Mono's signals for its collector interrupt the wait: it is taken up again. */
+    while (waitpid(pid, &status, 0) < 0)
+        if (errno != EINTR)
+            return 31;
     return WIFEXITED(status) && WEXITSTATUS(status) == 0 ? 42 : 31;
 }
