@@ -82,13 +82,15 @@ End Module
 ''' <summary>
 ''' Answers the modal dialogs that open while it lives, in order, as a person would: "OK",
 ''' "Cancel" or "Yes" presses that button; "Save|name" or "Open|name" types the name into the file
-''' dialog first. A dialog with no answer left is closed. Said keeps what each message box said.
+''' dialog first. A dialog with no answer left, or none it can take, is closed. Said keeps what
+''' each message box said.
 ''' </summary>
 Friend Class Dialogs
     Implements IDisposable
     Friend ReadOnly Said As New List(Of String)
     Private ReadOnly answers As Queue(Of String)
     Private ReadOnly answered As New HashSet(Of Form)
+    Private ReadOnly seen As New Dictionary(Of Form, Integer)
     Private WithEvents clock As New Timer With {.Interval = 100}
 
     Friend Sub New(ByVal ParamArray answers() As String)
@@ -97,19 +99,27 @@ Friend Class Dialogs
     End Sub
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles clock.Tick
+        answered.RemoveWhere(Function(d) Not d.Visible)
         For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Modal And d.Visible And Not answered.Contains(d)).ToArray()
+            Dim controls As IEnumerable(Of Control) = Inside(dialog)
+            Dim words() As String = If(answers.Count = 0, New String() {}, answers.Peek().Split("|"c))
+            Dim button As Button = controls.OfType(Of Button)().FirstOrDefault(Function(b) words.Length > 0 AndAlso b.Text = words(0))
+            ' Answered half a second after it shows, as a person would: Mono's file dialog fills its
+            ' list on another thread, and a press while it does so can lock the two.
+            seen(dialog) = If(seen.ContainsKey(dialog), seen(dialog), 0) + 1
+            If seen(dialog) < 5 Or (button IsNot Nothing AndAlso Not button.CanSelect) Then Continue For
+            seen.Remove(dialog)
             answered.Add(dialog)
             Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If message IsNot Nothing Then Said.Add(message.GetValue(dialog))
-            If answers.Count = 0 Then
+            If button Is Nothing Then
                 dialog.BeginInvoke(New MethodInvoker(AddressOf dialog.Close))
                 Continue For
             End If
-            Dim words() As String = answers.Dequeue().Split("|"c)
-            Dim controls As IEnumerable(Of Control) = Inside(dialog)
+            answers.Dequeue()
             If words.Length > 1 Then controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = words(1)
             ' Pressed after this tick ends: a dialog that the press opens gets its answer too.
-            dialog.BeginInvoke(New MethodInvoker(AddressOf controls.OfType(Of Button)().First(Function(b) b.Text = words(0)).PerformClick))
+            dialog.BeginInvoke(New MethodInvoker(AddressOf button.PerformClick))
         Next
     End Sub
 
