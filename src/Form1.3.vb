@@ -124,7 +124,6 @@ Partial Class Form1
                 End If
                 ' Stores into the row of currentitem, not of the line being drawn.
                 arr(currentitem, 2) = icalgL
-                g88.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
                 ' AllowDrop carries the shadow setting, as the radio handler reads it into
                 ' CheckShadow. The shadow is a gray copy one preview pixel right and sc pixels
                 ' down, then covered by the text in its own colour.

@@ -1,11 +1,13 @@
 /*
  * Stand-in for Windows' shell32.dll, built as libshell32.so beside LorlaTra.exe, where Mono finds it.
  * Only ShellExecuteA, as Module1 declares it: "open" hands the file or address to xdg-open, "print"
- * hands the file to lp (the CUPS queue of stubs/printer.sh). It waits for that command and returns
- * 42 (above 32) when it succeeded; 2 when there is no file, 31 when the verb is unknown or the
- * command could not start or failed, as Windows reports such failures.
+ * hands the file to lp (the CUPS queue of stubs/printer.sh); a backslash in the file name is read as
+ * the separator it is on Windows. It waits for that command and returns 42 (above 32) when it
+ * succeeded; 2 when there is no file, 31 when the verb is unknown or the command could not start or
+ * failed, as Windows reports such failures.
  */
 #include <errno.h>
+#include <limits.h>
 #include <string.h>
 #include <sys/wait.h>
 #include <unistd.h>
@@ -14,6 +16,8 @@ int ShellExecuteA(int hwnd, const char *operation, const char *file, const char 
                   const char *directory, int show)
 {
     char *argv[3];
+    char path[PATH_MAX];
+    char *c;
     int status;
     pid_t pid;
 
@@ -25,7 +29,12 @@ int ShellExecuteA(int hwnd, const char *operation, const char *file, const char 
         argv[0] = "lp";
     else
         return 31;
-    argv[1] = (char *)file;
+    strncpy(path, file, sizeof path - 1);
+    path[sizeof path - 1] = '\0';
+    for (c = path; *c; c++)
+        if (*c == '\\')
+            *c = '/';
+    argv[1] = path;
     argv[2] = NULL;
     pid = fork();
     if (pid < 0)

@@ -25,6 +25,11 @@ Public Class InsertTests
             InsertText(f, "Hello")
             f.Opaque1.SelectedIndex = 5
             Assert.DoesNotContain(Color.Red.ToArgb(), Pixels(f.PictureBox1.Image))
+            ' The saved label blends the text with the background as the screen does, once.
+            f.finalizeit(0)
+            Dim redness As Func(Of IEnumerable(Of Integer), Integer) = Function(found) found.Max(Function(c) Color.FromArgb(c).R - CInt(Color.FromArgb(c).G))
+            Dim label As Bitmap = bmp88.Clone(New Rectangle(0, 0, f.PictureBox1.Right * 6, f.PictureBox1.Bottom * 6), bmp88.PixelFormat)
+            Assert.InRange(redness(Pixels(label)), redness(Pixels(f.PictureBox1.Image)) - 20, redness(Pixels(f.PictureBox1.Image)) + 20)
             f.Opaque1.SelectedIndex = 0
             f.CheckShadow.Checked = True
             Assert.Contains(Color.Gray.ToArgb(), Pixels(f.PictureBox1.Image))
