@@ -210,24 +210,24 @@ Partial Friend Class Form1
         Dim wmwriter As StreamWriter = New StreamWriter(fntemplate)
         Dim t1 As String
         t1 = TextBox1.Text
-        ' Line breaks become "|#|" so each block stays on one line, as opentemplate reads line by
-        ' line.
-        t1 = t1.Replace(vbCrLf, "|#|")
+        ' Line breaks (CRLF, or the bare LF that a text box may give) become "|#|" so each block
+        ' stays on one line, as opentemplate reads line by line.
+        t1 = t1.Replace(vbCrLf, "|#|").Replace(vbLf, "|#|")
         Dim t2 As String
         t2 = TextBox2.Text
-        t2 = t2.Replace(vbCrLf, "|#|")
+        t2 = t2.Replace(vbCrLf, "|#|").Replace(vbLf, "|#|")
         Dim t3 As String
         t3 = TextBox3.Text
-        t3 = t3.Replace(vbCrLf, "|#|")
+        t3 = t3.Replace(vbCrLf, "|#|").Replace(vbLf, "|#|")
         Dim t4 As String
         t4 = TextBox4.Text
-        t4 = t4.Replace(vbCrLf, "|#|")
+        t4 = t4.Replace(vbCrLf, "|#|").Replace(vbLf, "|#|")
         Dim t5 As String
         t5 = TextBox5.Text
-        t5 = t5.Replace(vbCrLf, "|#|")
+        t5 = t5.Replace(vbCrLf, "|#|").Replace(vbLf, "|#|")
         Dim t6 As String
         t6 = TextBox6.Text
-        t6 = t6.Replace(vbCrLf, "|#|")
+        t6 = t6.Replace(vbCrLf, "|#|").Replace(vbLf, "|#|")
         ' Field order on each line must match the indexes read in opentemplate.
         wmwriter.Write((PictureBox0.Width) & ",")
         wmwriter.Write((PictureBox0.Height) & ",")

@@ -80,6 +80,33 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Public Sub ATextInsertOfTwoLinesStaysOnItsLineOfTheSpecificationAndReopensWithTheItemsAfterIt()
+        Dim d As String = Folder()
+        Using f As Form1 = Label(d)
+            f.TextBox1.Text = ""
+            Type(f.TextBox1, "Track List" & vbCr & "1. Intro")
+            f.ButtonInsert1.PerformClick()
+            Using New Dialogs("OK", "Save|" & d & "/label.jpg")
+                f.Button1.PerformClick()
+            End Using
+        End Using
+        Using reopened As New Form1()
+            reopened.Show()
+            Using New Dialogs("Open|" & d & "/label.cpx")
+                reopened.Button7.PerformClick()
+            End Using
+            Assert.Equal(New String() {"Track List", "1. Intro"}, reopened.TextBox1.Lines)
+            Assert.Equal(d & "/logo.bmp", reopened.PictureBox11.Tag)
+            Assert.Equal("RIM TEXT ROUND THE DISC", reopened.TextBox7.Text)
+            Assert.Equal("Locked", reopened.ToolTip1.GetToolTip(reopened.PictureBox1))
+            Using New Dialogs("OK", "Save|" & d & "/again.jpg")
+                reopened.Button1.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(File.ReadAllText(d & "/label.cpx"), File.ReadAllText(d & "/again.cpx"))
+    End Sub
+
+    <Fact>
     Public Sub SaveChoosesTheFormatByExtensionAndRefusesTheBackgroundsOwnName()
         Dim d As String = Folder()
         Using f As Form1 = Label(d)

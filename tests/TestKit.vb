@@ -57,6 +57,15 @@ Friend Module TestKit
         GetType(Control).GetMethod("OnMouse" & action, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
     End Sub
 
+    ''' <summary>
+    ''' Types into a control as the keyboard does, a character message (WM_CHAR) a key; vbCr is Return.
+    ''' </summary>
+    Friend Sub Type(ByVal target As Control, ByVal text As String)
+        For Each c As Char In text
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {Message.Create(target.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
+    End Sub
+
     Friend Function Pixels(ByVal image As Image) As HashSet(Of Integer)
         Dim b As Bitmap = image
         Dim found As New HashSet(Of Integer)
