@@ -201,7 +201,9 @@ Partial Friend Class Form1
             Dim destrect As New Rectangle(0, 0, PictureBox11.Width, PictureBox11.Height)
             G.DrawImage(PictureBox0.Image, destrect, srcrect, GraphicsUnit.Pixel)
             ' Values 0 to 3 make White, Black, Red or Blue see-through. Any other value overlays
-            ' the picture with no transparency.
+            ' the picture with no transparency. The colour is keyed out of a 32-bit ARGB copy, as
+            ' libgdiplus keys none out of a 24-bit or indexed bitmap.
+            bmp_a = New Bitmap(bmp_a)
             If opaque11_val = 0 Then
                 ' MakeTransparent changes bmp_a itself, so the transparent colour stays in effect
                 ' for later redraws.
@@ -222,6 +224,7 @@ Partial Friend Class Form1
             Dim srcrect As New Rectangle(PictureBox12.Left - PictureBox0.Left - Frame1.Left, PictureBox12.Top - PictureBox0.Top - Frame1.Top, PictureBox12.Width, PictureBox12.Height)
             Dim destrect As New Rectangle(0, 0, PictureBox12.Width, PictureBox12.Height)
             G.DrawImage(PictureBox0.Image, destrect, srcrect, GraphicsUnit.Pixel)
+            bmp_b = New Bitmap(bmp_b)
             If opaque12_val = 0 Then
                 bmp_b.MakeTransparent(Color.White)
             ElseIf opaque12_val = 1 Then

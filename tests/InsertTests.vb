@@ -45,8 +45,6 @@ Public Class InsertTests
             Graphics.FromImage(logo).Clear(Color.White)
             Graphics.FromImage(logo).FillRectangle(Brushes.Black, 40, 10, 20, 30)
             logo.Save(d & "/logo.bmp", Imaging.ImageFormat.Bmp)
-            ' libgdiplus makes a colour transparent only in a picture that has an alpha channel.
-            logo.Save(d & "/logo.png", Imaging.ImageFormat.Png)
         End Using
         Using f As Form1 = Opened(Picture(d & "/bg.jpg", 946, 710))
             Using New Dialogs("Open|" & d & "/logo.bmp")
@@ -64,13 +62,14 @@ Public Class InsertTests
             f.TextPictSize11.Text = "1"
             f.Button13.PerformClick()
 
-            Using New Dialogs("Open|" & d & "/logo.png")
-                f.ButtonPict11.PerformClick()
-            End Using
             f.Opaque11.SelectedIndex = 0
             Assert.DoesNotContain(Color.White.ToArgb(), Pixels(f.PictureBox11.Image))
             Assert.Contains(Color.Black.ToArgb(), Pixels(f.PictureBox11.Image))
             AssertShowsBackground(f, f.PictureBox11)
+            ' In the saved label too: the background where the logo is white, black in its mark.
+            f.finalizeit(0)
+            Assert.NotEqual(Color.White.ToArgb(), bmp88.GetPixel(55 * 6, 55 * 6).ToArgb())
+            Assert.Equal(Color.Black.ToArgb(), bmp88.GetPixel(95 * 6, 70 * 6).ToArgb())
         End Using
     End Sub
 
