@@ -416,7 +416,7 @@ Public Class FormHelp
     ''' text is handed to the shell, which opens it with the default handler.
     ''' </summary>
     Private Sub RichTextBox1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox1.LinkClicked
-        System.Diagnostics.Process.Start(e.LinkText)
+        ShellExecute(0, "open", e.LinkText, "", "", 1)
     End Sub
 
     ''' <summary>

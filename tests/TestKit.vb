@@ -140,3 +140,29 @@ Friend Class Dialogs
         clock.Dispose()
     End Sub
 End Class
+
+''' <summary>
+''' While it lives, commands of these names (such as xdg-open or lp) stand first on PATH, and each
+''' keeps what it is handed, its arguments or else its input; Handed gives it back.
+''' </summary>
+Friend Class Commands
+    Implements IDisposable
+    Private ReadOnly place As String = Folder()
+    Private ReadOnly path As String = Environment.GetEnvironmentVariable("PATH")
+
+    Friend Sub New(ByVal ParamArray names() As String)
+        For Each name As String In names
+            File.WriteAllText(place & "/" & name, "#!/bin/sh" & vbLf & "if [ $# -gt 0 ]; then echo ""$@""; else cat; fi > """ & place & "/" & name & ".handed""" & vbLf)
+            Process.Start("chmod", "+x " & place & "/" & name).WaitForExit()
+        Next
+        Environment.SetEnvironmentVariable("PATH", place & ":" & path)
+    End Sub
+
+    Friend Function Handed(ByVal name As String) As String
+        Return File.ReadAllText(place & "/" & name & ".handed").Trim()
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("PATH", path)
+    End Sub
+End Class

@@ -87,15 +87,28 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub HelpShowsTheHelpTextAndKeepsACopyBesideTheProgram()
+    Public Sub HelpShowsTheHelpTextKeepsACopyOpensItsLinksAndPrintsItsText()
         Dim copy As String = Path.Combine(Application.StartupPath, "LorlaTra.rtf")
         File.Delete(copy)
-        Using f As New Form1()
+        Using f As New Form1(), shell As New Commands("xdg-open", "lp")
             f.Show()
             f.Button9.PerformClick()
             Dim help As FormHelp = Application.OpenForms.OfType(Of FormHelp)().Single()
             Assert.Contains("Start a New CD Label Project", help.RichTextBox1.Text)
             Assert.True(File.Exists(copy))
+
+            help.RichTextBox1.Select(help.RichTextBox1.Text.IndexOf("www.labelorders.example"), 0)
+            help.RichTextBox1.ScrollToCaret()
+            Application.DoEvents()
+            Dim link As Point = help.RichTextBox1.GetPositionFromCharIndex(help.RichTextBox1.SelectionStart + 3)
+            Mouse(help.RichTextBox1, "Move", link.X + 2, link.Y + 4)
+            Mouse(help.RichTextBox1, "Down", link.X + 2, link.Y + 4)
+            Assert.Equal("www.labelorders.example", shell.Handed("xdg-open"))
+            Assert.True(help.Visible)
+
+            help.Button2.PerformClick()
+            Assert.Contains("Step 1: Open File", shell.Handed("lp"))
+            Assert.DoesNotContain("\par", shell.Handed("lp"))
             help.Button1.PerformClick()
             Assert.Empty(Application.OpenForms.OfType(Of FormHelp)())
         End Using
@@ -115,21 +128,12 @@ Public Class WindowTests
 
     <Fact>
     Public Sub SendOrderOpensTheOrderPageThroughTheShell()
-        Dim d As String = Folder()
-        File.WriteAllText(d & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$1"" > """ & d & "/opened""" & vbLf)
-        Process.Start("chmod", "+x " & d & "/xdg-open").WaitForExit()
-        Dim path As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", d & ":" & path)
-        Try
-            Using f As New Form1(), answers As New Dialogs("OK")
-                f.Show()
-                f.Button16.PerformClick()
-                Assert.StartsWith("Now accessing", answers.Said.Single())
-            End Using
-            Assert.Equal("www.labelshop.example", File.ReadAllText(d & "/opened").Trim())
-        Finally
-            Environment.SetEnvironmentVariable("PATH", path)
-        End Try
+        Using f As New Form1(), answers As New Dialogs("OK"), shell As New Commands("xdg-open")
+            f.Show()
+            f.Button16.PerformClick()
+            Assert.StartsWith("Now accessing", answers.Said.Single())
+            Assert.Equal("www.labelshop.example", shell.Handed("xdg-open"))
+        End Using
     End Sub
 
     <Fact>
