@@ -257,6 +257,9 @@ Partial Friend Class Form1
     Public Sub saveit(ByVal ty As Integer)
         On Error Resume Next
         Dim pico, ext As String
+        ' savefile stays empty unless the picture is written, so Createtemplate writes no .cpx for
+        ' a save that was cancelled, refused or failed.
+        savefile = ""
         SaveFileDialog1.Title = "Save File As"
         SaveFileDialog1.Filter = "Save in JPEG Format (*.jpg)|*.jpg|Save in TIFF Format (*.tif)|*.tif|Save in Bitmap Format (*.bmp)|*.bmp|Other Formats (*.*)|*.*"
         If ty = 0 Then
@@ -265,7 +268,7 @@ Partial Friend Class Form1
         ElseIf ty = 1 Then
             SaveFileDialog1.FileName = "CD" & GetDriveSerial() & "_01_ins"
         End If
-        SaveFileDialog1.ShowDialog()
+        If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         Dim i As Integer
         ' The name is trimmed and lowercased, so the check against the source file ignores case.
         pico = Trim(SaveFileDialog1.FileName.ToLower())
@@ -280,6 +283,7 @@ Partial Friend Class Form1
         Dim codecs() As System.Drawing.Imaging.ImageCodecInfo
         Dim myEncoderParameters As System.Drawing.Imaging.EncoderParameters
         Dim myImageCodecInfo As System.Drawing.Imaging.ImageCodecInfo
+        Err.Clear()
         ' A .tif extension selects TIFF even when another filter is chosen. TIFF is tested before
         ' BMP, so it wins if both match.
         If SaveFileDialog1.FilterIndex = 2 Or ext = ".tif" Then
@@ -320,6 +324,11 @@ Partial Friend Class Form1
             myEncoderParameters.Param(0) = myEncoderParameter123
 
             pb88.Image.Save(SaveFileDialog1.FileName, myImageCodecInfo, myEncoderParameters)
+        End If
+        ' A picture that could not be written, e.g. into a folder that takes no files, is reported.
+        If Err.Number <> 0 Then
+            MsgBox("The file could not be saved: " & Err.Description)
+            savefile = ""
         End If
     End Sub
 

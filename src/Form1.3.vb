@@ -405,7 +405,8 @@ Partial Class Form1
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.Title = "Select Insert Graphics (e.g. Logo)"
         OpenFileDialog1.Filter = "Bitmap (*.bmp)|*.bmp|All Files (*.*)|*.*"
-        OpenFileDialog1.ShowDialog()
+        ' Cancel keeps the picture already chosen.
+        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
 
         If currentimage.Name = "PictureBox12" Then PictureBox12.Tag = OpenFileDialog1.FileName Else PictureBox11.Tag = OpenFileDialog1.FileName
         pict_update()
@@ -451,10 +452,11 @@ Partial Class Form1
         If currentimage.Name = "PictureBox11" Then
             ' Appending "x" guarantees a second part. Example: "2" gives width factor 2 and height
             ' -1, so the height then follows the aspect ratio.
-            Dim SU As String = pictsize11_val & "x"
+            Dim SU As String = TextPictSize11.Text & "x"
             Dim PS As String() = SU.Split("x")
             If Val(PS(0)) = 0 Then vX = 1.0 Else vX = Val(PS(0))
             If Val(PS(1)) = 0 Then vY = -1 Else vY = Val(PS(1))
+            Dim lastbmp As Bitmap = bmp_a
             bmp_a = New Bitmap(b)
             Dim resn As Integer = bmp_a.HorizontalResolution
             If resn = 0 Then resn = 100
@@ -466,6 +468,8 @@ Partial Class Form1
             If clk > 500 Or clk1 > 500 Or (clk1 + clk > 750) Then
                 MsgBox("Insert Graphcis is too large.  Please set Size to a lower value. ")
                 bmp_a.Dispose()
+                ' The picture in place stays, on screen and in the label.
+                bmp_a = lastbmp
                 Exit Sub
             End If
             PictureBox12.BringToFront()
@@ -485,16 +489,18 @@ Partial Class Form1
             ' The size setting is stored only after the image loaded and passed the limits.
             pictsize11_val = TextPictSize11.Text
         ElseIf currentimage.Name = "PictureBox12" Then
-            Dim SU As String = pictsize12_val & "x"
+            Dim SU As String = TextPictSize11.Text & "x"
             Dim PS As String() = SU.Split("x")
             If Val(PS(0)) = 0 Then vX = 1.0 Else vX = Val(PS(0))
             If Val(PS(1)) = 0 Then vY = -1 Else vY = Val(PS(1))
+            Dim lastbmp As Bitmap = bmp_b
             bmp_b = New Bitmap(b)
             Dim resn As Integer = bmp_b.HorizontalResolution
             If resn = 0 Then resn = 100
             If bmp_b.Width / resn * 100 * vX > 300 Or bmp_b.Height / resn * 100 * vY > 300 Then
                 MsgBox("Insert Graphcis is too large.  Please set Size to a lower value. ")
                 bmp_b.Dispose()
+                bmp_b = lastbmp
                 Exit Sub
             End If
             PictureBox11.BringToFront()

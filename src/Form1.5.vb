@@ -79,15 +79,15 @@ Partial Friend Class Form1
             ' here.
             If SplitSt(2) = True Then
                 If SplitSt(3) = True Then
-                    fnt = New Font(fn, SplitSt(1), FontStyle.Bold Or FontStyle.Italic)
+                    fnt = New Font(fn, CSng(Val(SplitSt(1))), FontStyle.Bold Or FontStyle.Italic)
                 Else
-                    fnt = New Font(fn, SplitSt(1), FontStyle.Bold)
+                    fnt = New Font(fn, CSng(Val(SplitSt(1))), FontStyle.Bold)
                 End If
             Else
                 If SplitSt(3) = True Then
-                    fnt = New Font(fn, SplitSt(1), FontStyle.Italic)
+                    fnt = New Font(fn, CSng(Val(SplitSt(1))), FontStyle.Italic)
                 Else
-                    fnt = New Font(fn, SplitSt(1), FontStyle.Regular)
+                    fnt = New Font(fn, CSng(Val(SplitSt(1))), FontStyle.Regular)
                 End If
             End If
             TBox.Font = fnt
@@ -124,6 +124,8 @@ Partial Friend Class Form1
         SplitSt = Stemplate(7).Split(New Char() {CChar(",")}, 7)
         opaque11_val = SplitSt(0)
         pictsize11_val = SplitSt(1)
+        ' Graphics 1 is selected after loading, so the size box shows its size.
+        TextPictSize11.Text = pictsize11_val
         PictureBox11.Left = SplitSt(2)
         PictureBox11.Top = SplitSt(3)
         PictureBox11.Width = SplitSt(4)
@@ -199,7 +201,8 @@ Partial Friend Class Form1
         Dim fn As String
         Dim fntemplate As FileStream
         ' Replaces the last three characters of the save name, e.g. "label.jpg" becomes
-        ' "label.cpx".
+        ' "label.cpx". No picture saved, no template.
+        If savefile = "" Then Exit Sub
         F = Mid(savefile, 1, savefile.Length() - 3) + "cpx"
         ' An existing template is emptied and overwritten, and a missing one is created.
         If IO.File.Exists(F) Then
@@ -239,7 +242,9 @@ Partial Friend Class Form1
         wmwriter.WriteLine()
 
         wmwriter.Write((TextBox1.Font.Name) & ",")
-        wmwriter.Write((TextBox1.Font.Size) & ",")
+        ' Sizes are written with a decimal point in any culture, as a comma would add a field;
+        ' opentemplate reads them back with Val.
+        wmwriter.Write((TextBox1.Font.Size.ToString(Globalization.CultureInfo.InvariantCulture)) & ",")
         wmwriter.Write((TextBox1.Font.Bold) & ",")
         wmwriter.Write((TextBox1.Font.Italic) & ",")
         wmwriter.Write((TextBox1.ForeColor.R) & ",")
@@ -256,7 +261,7 @@ Partial Friend Class Form1
         wmwriter.WriteLine()
 
         wmwriter.Write((TextBox2.Font.Name) & ",")
-        wmwriter.Write((TextBox2.Font.Size) & ",")
+        wmwriter.Write((TextBox2.Font.Size.ToString(Globalization.CultureInfo.InvariantCulture)) & ",")
         wmwriter.Write((TextBox2.Font.Bold) & ",")
         wmwriter.Write((TextBox2.Font.Italic) & ",")
         wmwriter.Write((TextBox2.ForeColor.R) & ",")
@@ -271,7 +276,7 @@ Partial Friend Class Form1
         wmwriter.WriteLine()
 
         wmwriter.Write((TextBox3.Font.Name) & ",")
-        wmwriter.Write((TextBox3.Font.Size) & ",")
+        wmwriter.Write((TextBox3.Font.Size.ToString(Globalization.CultureInfo.InvariantCulture)) & ",")
         wmwriter.Write((TextBox3.Font.Bold) & ",")
         wmwriter.Write((TextBox3.Font.Italic) & ",")
         wmwriter.Write((TextBox3.ForeColor.R) & ",")
@@ -286,7 +291,7 @@ Partial Friend Class Form1
         wmwriter.WriteLine()
 
         wmwriter.Write((TextBox4.Font.Name) & ",")
-        wmwriter.Write((TextBox4.Font.Size) & ",")
+        wmwriter.Write((TextBox4.Font.Size.ToString(Globalization.CultureInfo.InvariantCulture)) & ",")
         wmwriter.Write((TextBox4.Font.Bold) & ",")
         wmwriter.Write((TextBox4.Font.Italic) & ",")
         wmwriter.Write((TextBox4.ForeColor.R) & ",")
@@ -301,7 +306,7 @@ Partial Friend Class Form1
         wmwriter.WriteLine()
 
         wmwriter.Write((TextBox5.Font.Name) & ",")
-        wmwriter.Write((TextBox5.Font.Size) & ",")
+        wmwriter.Write((TextBox5.Font.Size.ToString(Globalization.CultureInfo.InvariantCulture)) & ",")
         wmwriter.Write((TextBox5.Font.Bold) & ",")
         wmwriter.Write((TextBox5.Font.Italic) & ",")
         wmwriter.Write((TextBox5.ForeColor.R) & ",")
@@ -316,7 +321,7 @@ Partial Friend Class Form1
         wmwriter.WriteLine()
 
         wmwriter.Write((TextBox6.Font.Name) & ",")
-        wmwriter.Write((TextBox6.Font.Size) & ",")
+        wmwriter.Write((TextBox6.Font.Size.ToString(Globalization.CultureInfo.InvariantCulture)) & ",")
         wmwriter.Write((TextBox6.Font.Bold) & ",")
         wmwriter.Write((TextBox6.Font.Italic) & ",")
         wmwriter.Write((TextBox6.ForeColor.R) & ",")

@@ -16,6 +16,13 @@ Public Class InsertTests
             f.Button12.PerformClick()
             Assert.Equal("", f.TextBox1.Text)
             Assert.Equal(-150, f.PictureBox1.Top)
+
+            ' With Text Insert 4 checked, the first text box taking focus serves insert 4.
+            f.RadioButton4.Checked = True
+            f.TextBox1.Focus()
+            f.TextBox4.Text = "Four"
+            f.ButtonInsert1.PerformClick()
+            Assert.Equal(New Point(6, 6), f.PictureBox4.Location)
         End Using
     End Sub
 
@@ -59,6 +66,13 @@ Public Class InsertTests
                 Assert.Contains("too large", answers.Said.Single())
             End Using
             Assert.Equal(100, f.PictureBox11.Width)
+            ' The logo in place stays in the label, and Cancel in Select File keeps it.
+            f.finalizeit(0)
+            Assert.Equal(Color.Black.ToArgb(), bmp88.GetPixel(95 * 6, 70 * 6).ToArgb())
+            Using New Dialogs("Cancel", "Cancel")
+                f.ButtonPict11.PerformClick()
+            End Using
+            Assert.Equal(d & "/logo.bmp", f.PictureBox11.Tag)
             f.TextPictSize11.Text = "1"
             f.Button13.PerformClick()
 
@@ -70,6 +84,10 @@ Public Class InsertTests
             f.finalizeit(0)
             Assert.NotEqual(Color.White.ToArgb(), bmp88.GetPixel(55 * 6, 55 * 6).ToArgb())
             Assert.Equal(Color.Black.ToArgb(), bmp88.GetPixel(95 * 6, 70 * 6).ToArgb())
+            ' Insert/Update takes the size just typed.
+            f.TextPictSize11.Text = "0.5"
+            f.ButtonPict12.PerformClick()
+            Assert.Equal(50, f.PictureBox11.Width)
         End Using
     End Sub
 

@@ -82,6 +82,9 @@ Public Class SaveTests
     <Fact>
     Public Sub ATextInsertOfTwoLinesStaysOnItsLineOfTheSpecificationAndReopensWithTheItemsAfterIt()
         Dim d As String = Folder()
+        ' Where a comma is the decimal sign too, as 8.25 points becomes 8,25.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Using f As Form1 = Label(d)
             f.TextBox1.Text = ""
             Type(f.TextBox1, "Track List" & vbCr & "1. Intro")
@@ -96,6 +99,8 @@ Public Class SaveTests
                 reopened.Button7.PerformClick()
             End Using
             Assert.Equal(New String() {"Track List", "1. Intro"}, reopened.TextBox1.Lines)
+            Assert.Equal("", reopened.TextBox2.Text)
+            Assert.Equal(8.25F, reopened.TextBox2.Font.Size)
             Assert.Equal(d & "/logo.bmp", reopened.PictureBox11.Tag)
             Assert.Equal("RIM TEXT ROUND THE DISC", reopened.TextBox7.Text)
             Assert.Equal("Locked", reopened.ToolTip1.GetToolTip(reopened.PictureBox1))
@@ -103,6 +108,7 @@ Public Class SaveTests
                 reopened.Button1.PerformClick()
             End Using
         End Using
+        Threading.Thread.CurrentThread.CurrentCulture = culture
         Assert.Equal(File.ReadAllText(d & "/label.cpx"), File.ReadAllText(d & "/again.cpx"))
     End Sub
 
@@ -128,6 +134,17 @@ Public Class SaveTests
                 Assert.Contains("cannot be the same as the original", answers.Said.Last())
             End Using
             Assert.Equal(New Size(946, 710), Image.FromFile(d & "/bg.jpg").Size)
+            ' A save refused, cancelled or failed writes no .cpx, nor any file.
+            Assert.False(File.Exists(d & "/label.cpx"))
+            Dim here() As String = Directory.GetFiles(".")
+            Using New Dialogs("Cancel")
+                f.MenuSaveCD.PerformClick()
+            End Using
+            Assert.Equal(here, Directory.GetFiles("."))
+            Using answers As New Dialogs("Save|/proc/label.jpg", "OK")
+                f.MenuSaveCD.PerformClick()
+                Assert.Contains("could not be saved", answers.Said.Single())
+            End Using
         End Using
     End Sub
 

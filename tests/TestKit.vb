@@ -119,6 +119,8 @@ Friend Class Dialogs
             If seen(dialog) < 5 Or (button IsNot Nothing AndAlso Not button.CanSelect) Then Continue For
             seen.Remove(dialog)
             answered.Add(dialog)
+            ' Mono shows a file dialog again in the same window.
+            AddHandler dialog.VisibleChanged, Sub() answered.Remove(dialog)
             Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If message IsNot Nothing Then Said.Add(message.GetValue(dialog))
             If button Is Nothing Then
