@@ -20,6 +20,7 @@ Partial Friend Class Form1
         F = currentcontrol.Font
         Dim G1 As Graphics = currentimage.CreateGraphics()
         sz = G1.MeasureString(currentcontrol.Text, F)
+        G1.Dispose()
         ' The box is resized to fit the measured text before its bitmap is created, so the bitmap
         ' matches the text extent.
         currentimage.Width = CInt(sz.Width)
@@ -103,6 +104,8 @@ Partial Friend Class Form1
             X1 = I
             G.DrawString(currentcontrol.Text, F, Brush1, X1, 0, SF)
         End If
+        G.Dispose()
+        Brush1.Dispose()
     End Sub
 
     ''' <summary>
@@ -143,6 +146,8 @@ Partial Friend Class Form1
         F = currentcontrol.Font
         Dim G1 As Graphics = Me.CreateGraphics()
         Dim sz As SizeF = G1.MeasureString(currentcontrol.Text, F)
+        G1.Dispose()
+        Brush1.Dispose()
         ' Boxes not yet placed on the face, or holding only blank text, are not redrawn.
         If currentimage.Top <= 0 Then Exit Sub
         If Trim(currentcontrol.Text) = "" Then Exit Sub
@@ -217,6 +222,7 @@ Partial Friend Class Form1
             End If
             ' The picture is stretched to the box size, on top of the copied background.
             G.DrawImage(bmp_a, 0, 0, PictureBox11.Width, PictureBox11.Height)
+            G.Dispose()
         ElseIf currentimage.Name = "PictureBox12" Then
             bmp12 = New Bitmap(PictureBox12.Width, PictureBox12.Height)
             PictureBox12.Image = bmp12
@@ -235,6 +241,7 @@ Partial Friend Class Form1
                 bmp_b.MakeTransparent(Color.Blue)
             End If
             G.DrawImage(bmp_b, 0, 0, PictureBox12.Width, PictureBox12.Height)
+            G.Dispose()
         End If
     End Sub
 

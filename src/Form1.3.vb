@@ -544,6 +544,7 @@ Partial Class Form1
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         On Error Resume Next
         ' finalizeit measures rim glyphs with g15, which is created here.
+        g15.Dispose()
         g15 = PictureBox0.CreateGraphics()
         PictureBox0.Refresh()
         draw_rim()

@@ -660,6 +660,8 @@ Partial Friend Class Form1
             ' Lets the form repaint and handle input between characters.
             Application.DoEvents()
         Next i
+        s2.Dispose()
+        myFont.Dispose()
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
@@ -679,6 +681,7 @@ Partial Friend Class Form1
         On Error Resume Next
         ' A new Graphics is taken each time. The Refresh clears any earlier rim, and blank rim
         ' text leaves it cleared.
+        g15.Dispose()
         g15 = PictureBox0.CreateGraphics
         PictureBox0.Refresh()
         If Trim(TextBox7.Text) = "" Then Exit Sub
@@ -702,8 +705,8 @@ Partial Friend Class Form1
         If OpenFileDialog1.FileName = "" Then
 
             myPictureBox = New PictureBox()
-            bmp.SetResolution(100, 100)
             bmp = New Bitmap(500, 500)
+            bmp.SetResolution(100, 100)
             myPictureBox.Image = bmp
             g = Graphics.FromImage(bmp)
             g.Clear(Color.White)

@@ -40,6 +40,7 @@ Partial Friend Class Form1
 
         ' A new Graphics is taken from PictureBox0 and the box is refreshed before redrawing. The
         ' rim is redrawn only when it has text.
+        g15.Dispose()
         g15 = PictureBox0.CreateGraphics()
         PictureBox0.Refresh()
         draw_hub()
@@ -169,10 +170,11 @@ Partial Friend Class Form1
     Private Sub draw_hub()
 
         On Error Resume Next
-        Dim bmpsq As Bitmap
+        ' Static, so the hub bitmap and Graphics of the last call are released below.
+        Static bmpsq As Bitmap
 
 
-        Dim g13 As System.Drawing.Graphics
+        Static g13 As System.Drawing.Graphics
         Dim srcrect1 As System.Drawing.Rectangle
         Dim srcrect2 As System.Drawing.Rectangle
 
@@ -199,6 +201,7 @@ Partial Friend Class Form1
         g13.DrawEllipse(pn, 6, 6, 140, 140)
         ' Alpha 150 of 255 leaves the copied label partly visible through the hub.
         g13.FillEllipse(bh, 32, 32, 88, 88)
+        bh.Dispose()
 
     End Sub
 

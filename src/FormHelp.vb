@@ -352,7 +352,7 @@ Public Class FormHelp
         rtfContents = rtfContents & "To see the final edited picture in detail click on the \b 'Preview' button \b0. \par \par "
 
         rtfContents = rtfContents & "Make any necessary adjustments to the picture, then re-save ('Save button') and review the picture again ('Preview' button), " & _
-               "until you are satisfied. \p \p "
+               "until you are satisfied. \par \par "
 
         rtfContents = rtfContents & "Finally, before you submit the picture for CD printing, click on the \b 'Test Print' \b0 button.  Select your printer and " & _
                "print the created picture to paper.  Review the printed picture carefully.\par \par \par "
