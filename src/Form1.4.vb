@@ -853,6 +853,9 @@ Partial Friend Class Form1
         RadioButton1.Checked = True
         nochange = 1
         RadioButton11.Checked = True
+        ' Setting Checked raises no Click, so no handler clears the flag; it is cleared here, or the
+        ' next zoom, opacity or alignment change would be ignored.
+        nochange = 0
         LabelLocation.Text = ""
 
         PictureBox0.Refresh()

@@ -153,6 +153,10 @@ Public Class WindowTests
             Assert.Equal(-150, f.PictureBox1.Top)
             Assert.Equal("", f.ToolTip1.GetToolTip(f.PictureBox1))
             Assert.Equal(Color.Black, f.TextBox1.ForeColor)
+            ' The first zoom change after Clear takes effect.
+            Dim width As Integer = f.PictureBox0.Width
+            f.ComboBoxSize.SelectedIndex = 8
+            Assert.NotEqual(width, f.PictureBox0.Width)
         End Using
     End Sub
 
