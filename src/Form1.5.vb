@@ -175,15 +175,20 @@ Partial Friend Class Form1
         Me.ToolTip1.SetToolTip(PictureBox11, SplitSt(6))
         Me.ToolTip1.SetToolTip(PictureBox12, SplitSt(7))
 
-        ' Lock state is stored as the tooltip text "Locked" on PictureBox1 and PictureBox11.
+        ' Lock state is stored as the tooltip text "Locked" on PictureBox1 and PictureBox11. The
+        ' lock boxes' handler locks currentimage, so that is the box each one stands for meanwhile.
+        lastimage = currentimage
+        currentimage = PictureBox1
         If SplitSt(0) = "Locked" Then
             Me.CheckLockText.Checked = True
             Me.CheckLockText.ForeColor = Color.Red
         End If
+        currentimage = PictureBox11
         If SplitSt(6) = "Locked" Then
             Me.CheckLockPict.Checked = True
             Me.CheckLockPict.ForeColor = Color.Red
         End If
+        currentimage = lastimage
 
         wmreader.Close()
         fstemplate.Close()

@@ -76,6 +76,12 @@ Public Class SaveTests
                 Assert.Equal(3, reopened.RimPrintTime.SelectedIndex)
                 AssertShowsBackground(reopened, reopened.PictureBox1)
             End Using
+            ' Reopened with another insert chosen, only the insert saved as locked is locked.
+            f.RadioButton2.PerformClick()
+            Using New Dialogs("Open|" & d & "/label.cpx")
+                f.Button7.PerformClick()
+            End Using
+            Assert.Equal("", f.ToolTip1.GetToolTip(f.PictureBox2))
         End Using
     End Sub
 
