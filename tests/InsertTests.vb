@@ -69,7 +69,7 @@ Public Class InsertTests
             ' The logo in place stays in the label, and Cancel in Select File keeps it.
             f.finalizeit(0)
             Assert.Equal(Color.Black.ToArgb(), bmp88.GetPixel(95 * 6, 70 * 6).ToArgb())
-            Using New Dialogs("Cancel", "Cancel")
+            Using New Dialogs("Cancel")
                 f.ButtonPict11.PerformClick()
             End Using
             Assert.Equal(d & "/logo.bmp", f.PictureBox11.Tag)
