@@ -68,7 +68,7 @@ Partial Friend Class Form1
 
     End Sub
 
-    Private Sub Comboboxrim_selectedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxRim.SelectedIndexChanged
+    Private Sub ComboBoxRim_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxRim.SelectedIndexChanged
         ' The rim is redrawn only when its text is not blank.
         If Trim(TextBox7.Text) <> "" Then
             g15 = PictureBox0.CreateGraphics()
@@ -105,7 +105,7 @@ Partial Friend Class Form1
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Enter
+    Private Sub TextBox1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Enter
 
         Dim choice As Boolean = True
 
@@ -245,7 +245,7 @@ Partial Friend Class Form1
         On Error Resume Next
         Dim rb As RadioButton = Me.Controls.Find(sender.Name.Replace("PictureBox", "RadioButton"), True)(0)
         rb.Checked = True
-        RadioButton1_CheckedChanged(rb, e)
+        RadioButton_Click(rb, e)
         If ToolTip1.GetToolTip(sender) = "Locked" Then Exit Sub
         blnMoving = True
         MouseDownX = e.X

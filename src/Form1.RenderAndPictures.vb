@@ -300,7 +300,7 @@ Partial Class Form1
     ''' Fires on Click and dispatches on the sender's name. Items 1 to 6 are text lines, and 11 and
     ''' 12 are logos, which leave currentcontrol unchanged.
     ''' </summary>
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton1.Click, RadioButton2.Click, RadioButton3.Click, RadioButton4.Click, RadioButton5.Click, RadioButton6.Click, RadioButton11.Click, RadioButton12.Click
+    Private Sub RadioButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton1.Click, RadioButton2.Click, RadioButton3.Click, RadioButton4.Click, RadioButton5.Click, RadioButton6.Click, RadioButton11.Click, RadioButton12.Click
         On Error Resume Next
         Select Case sender.name
             Case "RadioButton1"

@@ -1049,7 +1049,7 @@ Partial Friend Class Form1
         nochange = 0
     End Sub
 
-    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEdit.Select
+    Private Sub MenuEdit_Select(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEdit.Select
         Dim z As Boolean
         z = True
         On Error Resume Next

@@ -16,10 +16,10 @@ Public Class FormHelp
     End Sub
 
     ''' <summary>
-    ''' Handles MyBase.Load whatever its name. Every step below runs under On Error Resume Next, so
+    ''' Handles MyBase.Load. Every step below runs under On Error Resume Next, so
     ''' a failure at any point is skipped and the form still opens.
     ''' </summary>
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormHelp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' From here on errors are not reported. A failing statement is skipped and execution
         ' continues with the next one.
@@ -435,7 +435,7 @@ Public Class FormHelp
         Dim rtn As Integer
 
 
-        ' Must match the file written by Form2_Load. If that file was never written, both shell
+        ' Must match the file written by FormHelp_Load. If that file was never written, both shell
         ' calls fail and the last message is shown.
         DocFilename = Application.StartupPath & "\LorlaTra.rtf"
 
