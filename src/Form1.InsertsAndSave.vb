@@ -7,7 +7,6 @@ Partial Friend Class Form1
 
     Public Sub add_text()
         On Error Resume Next
-        Dim I As Integer
         ' A box that has not been placed yet (negative Top) is first moved just inside Frame1.
         If currentimage.Top < 0 Then
             currentimage.Left = Frame1.Left + 6
@@ -94,14 +93,10 @@ Partial Friend Class Form1
         If currentcontrol.AllowDrop = False Then
             G.DrawString(currentcontrol.Text, F, Brush1, X1, 0, SF)
         Else
-            Dim temp123 As Color
-            temp123 = Brush1.Color
-            I = X1
+            Dim fg As Color = Brush1.Color
             Brush1.Color = Color.Gray
-            X1 = X1 + 1
-            G.DrawString(currentcontrol.Text, F, Brush1, X1, 1, SF)
-            Brush1.Color = temp123
-            X1 = I
+            G.DrawString(currentcontrol.Text, F, Brush1, X1 + 1, 1, SF)
+            Brush1.Color = fg
             G.DrawString(currentcontrol.Text, F, Brush1, X1, 0, SF)
         End If
         G.Dispose()
@@ -142,12 +137,6 @@ Partial Friend Class Form1
         If FontDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             currentcontrol.Font = FontDialog1.Font
         End If
-        Dim Brush1 As SolidBrush = New SolidBrush(Color.FromArgb(CInt(Val(Opaque1.Text) * 2.55), currentcontrol.ForeColor))
-        F = currentcontrol.Font
-        Dim G1 As Graphics = Me.CreateGraphics()
-        Dim sz As SizeF = G1.MeasureString(currentcontrol.Text, F)
-        G1.Dispose()
-        Brush1.Dispose()
         ' Boxes not yet placed on the face, or holding only blank text, are not redrawn.
         If currentimage.Top <= 0 Then Exit Sub
         If Trim(currentcontrol.Text) = "" Then Exit Sub
@@ -159,7 +148,6 @@ Partial Friend Class Form1
         On Error Resume Next
         ColorDialog1.Color = currentcontrol.ForeColor
         If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Dim color1 As Color = ColorDialog1.Color
             currentcontrol.ForeColor = ColorDialog1.Color
         End If
         If currentimage.Top <= 0 Then Exit Sub

@@ -14,29 +14,29 @@ Partial Friend Class Form1
 
     Private Sub ButtonMinus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonMinus.Click
         On Error Resume Next
-        Dim constsize As Integer
-        If ComboBoxSize.SelectedIndex() < 4 Then
+        Dim newindex As Integer
+        If ComboBoxSize.SelectedIndex < 4 Then
             ' Steps the size down by four entries and never goes below index 0. For example, 6
             ' becomes 2 and 3 becomes 0.
-            constsize = ComboBoxSize.SelectedIndex() - ComboBoxSize.SelectedIndex()
+            newindex = 0
         Else
-            constsize = ComboBoxSize.SelectedIndex() - 4
+            newindex = ComboBoxSize.SelectedIndex - 4
         End If
-        ComboBoxSize.SelectedIndex() = constsize
+        ComboBoxSize.SelectedIndex = newindex
     End Sub
 
     Private Sub ButtonPlus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPlus.Click
         On Error Resume Next
-        Dim constsize As Integer
+        Dim newindex As Integer
         ' Steps the size up by four entries, capped at the last entry. With 10 items, index 5 or
         ' higher goes to 9 and index 3 goes to 7.
-        If ComboBoxSize.SelectedIndex() > ComboBoxSize.Items.Count() - 5 Then
-            constsize = ComboBoxSize.Items.Count() - 1
+        If ComboBoxSize.SelectedIndex > ComboBoxSize.Items.Count - 5 Then
+            newindex = ComboBoxSize.Items.Count - 1
         Else
-            constsize = ComboBoxSize.SelectedIndex() + 4
+            newindex = ComboBoxSize.SelectedIndex + 4
         End If
 
-        ComboBoxSize.SelectedIndex() = constsize
+        ComboBoxSize.SelectedIndex = newindex
 
         ' A new Graphics is taken from PictureBox0 and the box is refreshed before redrawing. The
         ' rim is redrawn only when it has text.
@@ -53,8 +53,8 @@ Partial Friend Class Form1
 
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
         On Error Resume Next
-        ' Style 1 shows OK and Cancel, and only OK clears the items.
-        If MsgBox("Are you sure you want to clear all items.  To save the entries you should click on the Save button before you clear the items.", 1) = MsgBoxResult.Ok Then
+        ' Only OK clears the items.
+        If MsgBox("Are you sure you want to clear all items.  To save the entries you should click on the Save button before you clear the items.", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
             clear_all()
         End If
     End Sub
@@ -107,56 +107,55 @@ Partial Friend Class Form1
 
     Private Sub TextBox1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Enter
 
-        Dim choice As Boolean = True
 
         On Error Resume Next
 
         ' The first checked radio button in this order decides the current item. If none is
         ' checked, the current selections stay as they were.
-        If RadioButton1.Checked = choice Then
+        If RadioButton1.Checked Then
 
             currentitem = 1
             currentcontrol = TextBox1
             currentimage = PictureBox1
 
-        ElseIf RadioButton2.Checked = choice Then
+        ElseIf RadioButton2.Checked Then
 
             currentitem = 2
             currentcontrol = TextBox2
             currentimage = PictureBox2
 
-        ElseIf RadioButton3.Checked = choice Then
+        ElseIf RadioButton3.Checked Then
 
             currentitem = 3
             currentcontrol = TextBox3
             currentimage = PictureBox3
 
-        ElseIf RadioButton4.Checked = choice Then
+        ElseIf RadioButton4.Checked Then
 
             currentitem = 4
             currentcontrol = TextBox4
             currentimage = PictureBox4
 
 
-        ElseIf RadioButton5.Checked = choice Then
+        ElseIf RadioButton5.Checked Then
 
             currentitem = 5
             currentcontrol = TextBox5
             currentimage = PictureBox5
 
-        ElseIf RadioButton6.Checked = choice Then
+        ElseIf RadioButton6.Checked Then
 
             currentitem = 6
             currentcontrol = TextBox6
             currentimage = PictureBox6
 
-        ElseIf RadioButton11.Checked = choice Then
+        ElseIf RadioButton11.Checked Then
 
             ' Items 11 and 12 set only an image, so currentcontrol keeps its earlier value.
             currentitem = 11
             currentimage = PictureBox11
 
-        ElseIf RadioButton12.Checked = choice Then
+        ElseIf RadioButton12.Checked Then
 
             currentitem = 12
             currentimage = PictureBox12
@@ -298,13 +297,12 @@ Partial Friend Class Form1
     End Sub
 
     Private Sub CheckShadow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckShadow.CheckedChanged
-        Dim choice As Boolean = True
 
 
         On Error Resume Next
 
 
-        If CheckShadow.Checked = choice Then
+        If CheckShadow.Checked Then
             ' The shadow choice is stored in AllowDrop of the current text box.
             currentcontrol.AllowDrop = True
 
@@ -334,15 +332,13 @@ Partial Friend Class Form1
 
         Dim result As Integer
         Dim strurl As String
-        Dim openme As String
 
         strurl = "www.labelshop.example"
 
-        openme = "open"
         ' ShellExecute returns a value above 32 on success, and 32 or less is an error code. Show
         ' command 1 opens the window normally.
         ' Empty strings rather than vbNullString: Mono cannot copy a null String back from a Declare.
-        result = ShellExecute(0, openme, strurl, "", "", 1)
+        result = ShellExecute(0, "open", strurl, "", "", 1)
 
         ' result provides the handle of the instance
 
@@ -376,9 +372,9 @@ Partial Friend Class Form1
 
         If Trim(TextBox7.Text) <> "" Then
 
-            ' Style 3 offers Yes, No and Cancel, and any answer but Yes leaves without saving. The
+            ' Any answer but Yes leaves without saving. The
             ' prompt appears only when rim text exists.
-            If MsgBox("This option is for creating a file for the jewel case insert.  The rim text will be excluded.  If you prefer the insert to include the rim text, use the 'Save File for CD Printing' menu option instead.  OK to proceed?", 3) <> MsgBoxResult.Yes Then
+            If MsgBox("This option is for creating a file for the jewel case insert.  The rim text will be excluded.  If you prefer the insert to include the rim text, use the 'Save File for CD Printing' menu option instead.  OK to proceed?", MsgBoxStyle.YesNoCancel) <> MsgBoxResult.Yes Then
                 Exit Sub
             End If
 

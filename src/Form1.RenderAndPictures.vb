@@ -9,7 +9,6 @@ Partial Class Form1
     ''' 0 selects the smaller bitmap and is the only case that draws rim text.
     ''' </summary>
     Sub finalizeit(ByVal ty As Integer)
-        Dim ar As Boolean = True
         ' A failing step is skipped and drawing goes on, so one bad layer leaves a gap instead of
         ' stopping the render.
         On Error Resume Next
@@ -107,9 +106,9 @@ Partial Class Form1
                 Italic1 = F.Italic
                 ' The font is rebuilt at sc times its point size, keeping only bold and italic.
                 If Bold1 = False And Italic1 = False Then F = New Font(namef, sizef * sc, FontStyle.Regular)
-                If Bold1 = ar And Italic1 = False Then F = New Font(namef, sizef * sc, FontStyle.Bold)
-                If Bold1 = False And Italic1 = ar Then F = New Font(namef, sizef * sc, FontStyle.Italic)
-                If Bold1 = ar And Italic1 = ar Then F = New Font(namef, sizef * sc, FontStyle.Bold Or FontStyle.Italic)
+                If Bold1 = True And Italic1 = False Then F = New Font(namef, sizef * sc, FontStyle.Bold)
+                If Bold1 = False And Italic1 = True Then F = New Font(namef, sizef * sc, FontStyle.Italic)
+                If Bold1 = True And Italic1 = True Then F = New Font(namef, sizef * sc, FontStyle.Bold Or FontStyle.Italic)
                 If Tb.TextAlign = HorizontalAlignment.Center Then
                     SF.Alignment = StringAlignment.Center
                     ' icalgL is reused here as the horizontal anchor that the alignment in SF is
@@ -131,13 +130,9 @@ Partial Class Form1
                     g88.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
                 Else
                     Dim fg As Color = R.Color
-                    ' Restores the anchor so the shadow offset does not shift the main text.
-                    Dim icalg As Integer = icalgL
                     R.Color = Color.Gray
-                    icalgL += 1
-                    g88.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6 + 1 * sc, SF)
+                    g88.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL + 1) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6 + 1 * sc, SF)
                     R.Color = fg
-                    icalgL = icalg
                     g88.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
                 End If
             End If
@@ -382,15 +377,14 @@ Partial Class Form1
     ''' One opacity list serves both logos, and its value is kept separately per logo.
     ''' </summary>
     Private Sub Opaque11_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Opaque11.SelectedIndexChanged
-        Dim ar As Boolean = True
         On Error Resume Next
         If nochange = 1 Then
             nochange = 0
             Exit Sub
         End If
-        If RadioButton11.Checked = ar Then
+        If RadioButton11.Checked Then
             opaque11_val = Opaque11.SelectedIndex
-        ElseIf RadioButton12.Checked = ar Then
+        ElseIf RadioButton12.Checked Then
             opaque12_val = Opaque11.SelectedIndex
         End If
         pict_update()

@@ -995,10 +995,8 @@ Partial Friend Class Form1
     End Sub
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
-        Dim z As Boolean
-        z = True
         On Error Resume Next
-        If RadioButton11.Checked = z Then
+        If RadioButton11.Checked Then
             ' Clearing a slot restores the same size "1.0" and opacity index 4 that clear_all
             ' uses.
             bmp_a.Dispose()
@@ -1008,7 +1006,7 @@ Partial Friend Class Form1
             PictureBox11.Top = -150
             pictsize11_val = "1.0"
             opaque11_val = 4
-        ElseIf RadioButton12.Checked = z Then
+        ElseIf RadioButton12.Checked Then
             bmp_b.Dispose()
             PictureBox12.Tag = ""
             PictureBox12.Width = 15
@@ -1033,14 +1031,12 @@ Partial Friend Class Form1
     End Sub
 
     Private Sub Button13_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
-        Dim z As Boolean
-        z = True
         On Error Resume Next
-        If RadioButton11.Checked = z Then
+        If RadioButton11.Checked Then
             ' One size box serves both picture slots; the checked radio button decides which slot
             ' takes the value.
             pictsize11_val = TextPictSize11.Text
-        ElseIf RadioButton12.Checked = z Then
+        ElseIf RadioButton12.Checked Then
             pictsize12_val = TextPictSize11.Text
         End If
         ' nochange stays 1 only while pict_update runs.
@@ -1050,12 +1046,10 @@ Partial Friend Class Form1
     End Sub
 
     Private Sub MenuEdit_Select(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEdit.Select
-        Dim z As Boolean
-        z = True
         On Error Resume Next
         ' Menu items follow the focused control. When it is not a TextBox the cast raises an error
         ' that is skipped, so Undo, Copy and Cut keep their previous state.
-        If CType(Me.ActiveControl, TextBox).CanUndo = z Then
+        If CType(Me.ActiveControl, TextBox).CanUndo Then
             EditUndo.Enabled = True
         Else
             EditUndo.Enabled = False
@@ -1097,7 +1091,7 @@ Partial Friend Class Form1
         ' Undo with TextBox7 focused applies to it directly; from any other control it applies to
         ' the current layout text box.
         If Me.ActiveControl.Name = "TextBox7" Then
-            CType(TextBox7, System.Windows.Forms.TextBox).Undo()
+            TextBox7.Undo()
         Else
             currentcontrol.Undo()
         End If

@@ -431,7 +431,7 @@ Public Class FormHelp
 
         ' Passed as the show-window argument to both shell calls.
         Const SW_SHOW = 1
-        Dim DocFilename, tmpfile As String
+        Dim DocFilename As String
         Dim rtn As Integer
 
 
