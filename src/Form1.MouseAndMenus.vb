@@ -170,37 +170,37 @@ Partial Friend Class Form1
 
         On Error Resume Next
         ' Static, so the hub bitmap and Graphics of the last call are released below.
-        Static bmpsq As Bitmap
+        Static hubbitmap As Bitmap
 
 
-        Static g13 As System.Drawing.Graphics
-        Dim srcrect1 As System.Drawing.Rectangle
-        Dim srcrect2 As System.Drawing.Rectangle
+        Static hubgraphics As System.Drawing.Graphics
+        Dim destrect As System.Drawing.Rectangle
+        Dim srcrect As System.Drawing.Rectangle
 
-        g13.Dispose()
-        bmpsq.Dispose()
+        hubgraphics.Dispose()
+        hubbitmap.Dispose()
 
-        Dim bh As SolidBrush = New SolidBrush(Color.FromArgb(150, Color.DarkGray))
+        Dim hubbrush As SolidBrush = New SolidBrush(Color.FromArgb(150, Color.DarkGray))
 
-        bmpsq = New Bitmap(PictureBox_hub.Width, PictureBox_hub.Height)
+        hubbitmap = New Bitmap(PictureBox_hub.Width, PictureBox_hub.Height)
 
-        PictureBox_hub.Image = bmpsq
-        g13 = System.Drawing.Graphics.FromImage(bmpsq)
+        PictureBox_hub.Image = hubbitmap
+        hubgraphics = System.Drawing.Graphics.FromImage(hubbitmap)
 
         ' Maps the hub box onto PictureBox0's image. Subtracting the PictureBox0 and Frame1
         ' offsets turns form positions into image pixels.
-        srcrect2 = New Rectangle(PictureBox_hub.Left - PictureBox0.Left - Frame1.Left, PictureBox_hub.Top - PictureBox0.Top - Frame1.Top, PictureBox_hub.Width, PictureBox_hub.Height)
-        srcrect1 = New Rectangle(0, 0, PictureBox_hub.Width, PictureBox_hub.Height)
+        srcrect = New Rectangle(PictureBox_hub.Left - PictureBox0.Left - Frame1.Left, PictureBox_hub.Top - PictureBox0.Top - Frame1.Top, PictureBox_hub.Width, PictureBox_hub.Height)
+        destrect = New Rectangle(0, 0, PictureBox_hub.Width, PictureBox_hub.Height)
 
         ' The hub box covers part of the label, so the label pixels under it are copied in first
         ' and the hub is drawn over them.
-        g13.DrawImage(PictureBox0.Image, srcrect1, srcrect2, GraphicsUnit.Pixel)
+        hubgraphics.DrawImage(PictureBox0.Image, destrect, srcrect, GraphicsUnit.Pixel)
         ' Both shapes share the centre (76, 76): 6 + 140/2 and 32 + 88/2. The hub box must be at
         ' least 146 pixels square to show the whole circle.
-        g13.DrawEllipse(pn, 6, 6, 140, 140)
+        hubgraphics.DrawEllipse(pn, 6, 6, 140, 140)
         ' Alpha 150 of 255 leaves the copied label partly visible through the hub.
-        g13.FillEllipse(bh, 32, 32, 88, 88)
-        bh.Dispose()
+        hubgraphics.FillEllipse(hubbrush, 32, 32, 88, 88)
+        hubbrush.Dispose()
 
     End Sub
 

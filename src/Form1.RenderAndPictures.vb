@@ -140,8 +140,8 @@ Partial Class Form1
 
 
         If Trim(TextBox7.Text) <> "" And ty = 0 Then
-            Dim langleinc, linc As Single
-            linc = 3.14
+            Dim pi As Single
+            pi = 3.14
             Dim rimd As Integer = w * sc
             Dim rimprintt As String
             Dim mode As Integer
@@ -222,10 +222,10 @@ Partial Class Form1
                 Case 23
                     sa = -30
             End Select
-            Dim startang As Single
-            ' startang is a radius in output pixels, not an angle. Reversed text in mode 1 sits on
+            Dim rimradius As Single
+            ' The radius is in output pixels. Reversed text in mode 1 sits on
             ' a smaller circle than normal text.
-            If mode = 0 Then startang = (rimd - 13 * sc) / 2 Else startang = (rimd - 37 * sc) / 2
+            If mode = 0 Then rimradius = (rimd - 13 * sc) / 2 Else rimradius = (rimd - 37 * sc) / 2
             For x = 1 To rimprintt.Length
                 rimstr = Mid(rimprintt, x, 1)
                 If mode = 0 Then
@@ -236,42 +236,42 @@ Partial Class Form1
                     rimpc1 = Mid(rimprintt, x + 1, 1)
                     rp = g15.MeasureString(rimpc1, rimf)
                 End If
-                Dim lang As Single
-                Dim startangrad, startangrads As Single
-                Dim startx1, starty1 As Single
-                Dim drx As Single
+                Dim anglerad As Single
+                Dim sine, glyphx As Single
+                Dim glyphy As Single
+                Dim advance As Single
                 ' sa=0 puts the glyph at the left of the circle, 90 at the top and 180 at the
-                ' right. startx1 and startangrads become y and x around a centre at (startang,
-                ' startang), and the sa < 90 test picks the sign of the cosine.
-                lang = sa * linc / 180!
-                startangrad = Math.Sin(lang)
-                startx1 = startang * startangrad
-                startangrads = Math.Sqrt(startang * startang - startx1 * startx1)
+                ' right. glyphy and glyphx become y and x around a centre at (rimradius,
+                ' rimradius), and the sa < 90 test picks the sign of the cosine.
+                anglerad = sa * pi / 180!
+                sine = Math.Sin(anglerad)
+                glyphy = rimradius * sine
+                glyphx = Math.Sqrt(rimradius * rimradius - glyphy * glyphy)
                 If sa < 90 Then
-                    startangrads = startang - startangrads
-                    startx1 = startang - startx1
+                    glyphx = rimradius - glyphx
+                    glyphy = rimradius - glyphy
                 ElseIf sa >= 90 Then
-                    startangrads = startang + startangrads
-                    startx1 = startang - startx1
+                    glyphx = rimradius + glyphx
+                    glyphy = rimradius - glyphy
                 End If
                 g88.ResetTransform()
                 ' The measured width is reduced by 3.555 * sc. The advance never drops below 3.555
                 ' * sc, so narrow or empty measurements still move forward.
-                drx = rp.Width - 3.555 * sc
-                If drx < 3.555 * sc Then drx = 3.555 * sc
-                g88.TranslateTransform(startangrads + tp * sc, startx1 + tp * sc)
+                advance = rp.Width - 3.555 * sc
+                If advance < 3.555 * sc Then advance = 3.555 * sc
+                g88.TranslateTransform(glyphx + tp * sc, glyphy + tp * sc)
                 ' Small tilt that grows with glyph width. Mode 0 adds it and mode 1 subtracts it,
                 ' matching the opposite reading direction.
-                Dim lawt As Single = (rp.Width / rimd) * ((rp.Width + 156 / sc) / 2)
+                Dim tilt As Single = (rp.Width / rimd) * ((rp.Width + 156 / sc) / 2)
                 If mode = 0 Then
-                    g88.RotateTransform(sa - 90 + lawt)
+                    g88.RotateTransform(sa - 90 + tilt)
                 Else
-                    g88.RotateTransform(sa + 90 - lawt)
+                    g88.RotateTransform(sa + 90 - tilt)
                 End If
-                ' Converts the arc length drx into degrees on a circle of radius (w - 12) * sc /
+                ' Converts the arc length advance into degrees on a circle of radius (w - 12) * sc /
                 ' 2, with 3.14 standing in for pi. Example: w = 200 and sc = 6 give a radius of
-                ' 564, so drx = 24 advances sa by about 2.44 degrees.
-                sa += drx * (180 / ((w - 12) * sc * linc / 2))
+                ' 564, so advance = 24 advances sa by about 2.44 degrees.
+                sa += advance * (180 / ((w - 12) * sc * pi / 2))
 
 
                 ' Keeps sa within -90 to 270, the range the sa < 90 test above expects.
