@@ -284,17 +284,17 @@ Partial Friend Class Form1
         If SaveFileDialog1.FilterIndex = 2 Or ext = ".tif" Then
             'check to see if the ext happens to be .tif, even when the selected item is JPG
             'save as a TIFF image
-            bmp88.SetResolution(sc * 100, sc * 100)
-            pb88.Image.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Tiff)
+            labelbitmap.SetResolution(sc * 100, sc * 100)
+            labelbox.Image.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Tiff)
         ElseIf SaveFileDialog1.FilterIndex = 3 Or ext = ".bmp" Then
-            bmp88.SetResolution(sc * 100, sc * 100)
-            pb88.Image.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
+            labelbitmap.SetResolution(sc * 100, sc * 100)
+            labelbox.Image.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
         Else
             ' JPEG output uses only two resolutions: 600 dpi when sc is 6 and 300 dpi otherwise.
             If sc = 6 Then
-                bmp88.SetResolution(600, 600)
+                labelbitmap.SetResolution(600, 600)
             Else
-                bmp88.SetResolution(300, 300)
+                labelbitmap.SetResolution(300, 300)
             End If
             codecs = System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders()
             ' The loop keeps the last encoder whose MIME type is JPEG.
@@ -318,7 +318,7 @@ Partial Friend Class Form1
             myEncoderParameter123 = New System.Drawing.Imaging.EncoderParameter(myEncoder, myEncoderParameter123Value)
             myEncoderParameters.Param(0) = myEncoderParameter123
 
-            pb88.Image.Save(SaveFileDialog1.FileName, myImageCodecInfo, myEncoderParameters)
+            labelbox.Image.Save(SaveFileDialog1.FileName, myImageCodecInfo, myEncoderParameters)
         End If
         ' A picture that could not be written, e.g. into a folder that takes no files, is reported.
         If Err.Number <> 0 Then

@@ -40,8 +40,8 @@ Partial Friend Class Form1
 
         ' A new Graphics is taken from PictureBox0 and the box is refreshed before redrawing. The
         ' rim is redrawn only when it has text.
-        g15.Dispose()
-        g15 = PictureBox0.CreateGraphics()
+        rimgraphics.Dispose()
+        rimgraphics = PictureBox0.CreateGraphics()
         PictureBox0.Refresh()
         draw_hub()
         If Trim(TextBox7.Text) <> "" Then
@@ -71,7 +71,7 @@ Partial Friend Class Form1
     Private Sub ComboBoxRim_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxRim.SelectedIndexChanged
         ' The rim is redrawn only when its text is not blank.
         If Trim(TextBox7.Text) <> "" Then
-            g15 = PictureBox0.CreateGraphics()
+            rimgraphics = PictureBox0.CreateGraphics()
             PictureBox0.Refresh()
             draw_rim()
         End If
@@ -284,7 +284,7 @@ Partial Friend Class Form1
         If Not blnMoving Then Exit Sub
         blnMoving = False
         If sender Is PictureBox0 Then
-            g15 = PictureBox0.CreateGraphics()
+            rimgraphics = PictureBox0.CreateGraphics()
             PictureBox0.Refresh()
             draw_hub()
             add_all()
@@ -392,7 +392,7 @@ End Class
 
 Module Module1
     Public savefile As String
-    Public bmp88 As System.Drawing.Bitmap
+    Public labelbitmap As System.Drawing.Bitmap
     Public sc As Single
 
     Public Declare Ansi Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" ( _

@@ -428,8 +428,8 @@ Partial Friend Class Form1
         System.Windows.Forms.Application.DoEvents()
         add_all()
         ' A new Graphics is taken for the resized box before the hub and rim are redrawn.
-        g15.Dispose()
-        g15 = PictureBox0.CreateGraphics()
+        rimgraphics.Dispose()
+        rimgraphics = PictureBox0.CreateGraphics()
         PictureBox0.Refresh()
         Call draw_hub()
         If Trim(TextBox7.Text) <> "" Then

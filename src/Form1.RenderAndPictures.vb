@@ -5,7 +5,7 @@ Partial Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Renders background, logos, text lines and rim text into bmp88 at sc times preview size. ty =
+    ''' Renders background, logos, text lines and rim text into labelbitmap at sc times preview size. ty =
     ''' 0 selects the smaller bitmap and is the only case that draws rim text.
     ''' </summary>
     Sub finalizeit(ByVal ty As Integer)
@@ -18,19 +18,19 @@ Partial Class Form1
         Dim Tb As TextBox
         Dim icalgW, icalgH, icalgT, icalgL As Integer
         ' The previous output bitmap and graphics are released before new ones replace them.
-        bmp88.Dispose()
-        g88.Dispose()
+        labelbitmap.Dispose()
+        labelgraphics.Dispose()
         ' A background scrolled past the frame gives a positive crop offset. Example: Left = -40
         ' gives 40, which is then divided by the zoom percent.
         If PictureBox0.Left > 0 Then icalgL = 0 Else icalgL = 0 - PictureBox0.Left
         If PictureBox0.Top > 0 Then icalgT = 0 Else icalgT = 0 - PictureBox0.Top
         If sc = 6.0 Then
-            If ty = 0 Then bmp88 = New Bitmap(2834, 2834, PixelFormat.Format24bppRgb) Else bmp88 = New Bitmap(2870, 2870, PixelFormat.Format24bppRgb)
+            If ty = 0 Then labelbitmap = New Bitmap(2834, 2834, PixelFormat.Format24bppRgb) Else labelbitmap = New Bitmap(2870, 2870, PixelFormat.Format24bppRgb)
         Else
-            If ty = 0 Then bmp88 = New Bitmap(1417, 1417, PixelFormat.Format24bppRgb) Else bmp88 = New Bitmap(1435, 1435, PixelFormat.Format24bppRgb)
+            If ty = 0 Then labelbitmap = New Bitmap(1417, 1417, PixelFormat.Format24bppRgb) Else labelbitmap = New Bitmap(1435, 1435, PixelFormat.Format24bppRgb)
         End If
-        pb88.Image = bmp88
-        g88 = Graphics.FromImage(bmp88)
+        labelbox.Image = labelbitmap
+        labelgraphics = Graphics.FromImage(labelbitmap)
         If sc = 6.0 Then
             If ty = 0 Then
                 CR1 = New Rectangle(0, 0, 2834, 2834)
@@ -58,15 +58,15 @@ Partial Class Form1
 
         End If
         img2CR = New Rectangle(icalgL / CDbl(ComboBoxSize.Text) * 100, icalgT / CDbl(ComboBoxSize.Text) * 100, icalgW + 0, icalgH + 0)
-        g88.DrawImage(img2, CR1, img2CR, GraphicsUnit.Pixel)
+        labelgraphics.DrawImage(img2, CR1, img2CR, GraphicsUnit.Pixel)
 
 
         If PictureBox11.Tag <> "" Then
-            g88.DrawImage(bmp_a, (PictureBox11.Left - Frame1.Left - 0) * sc, (PictureBox11.Top - Frame1.Top - 0) * sc, PictureBox11.Width * sc, PictureBox11.Height * sc)
+            labelgraphics.DrawImage(bmp_a, (PictureBox11.Left - Frame1.Left - 0) * sc, (PictureBox11.Top - Frame1.Top - 0) * sc, PictureBox11.Width * sc, PictureBox11.Height * sc)
         End If
 
         If PictureBox12.Tag <> "" Then
-            g88.DrawImage(bmp_b, (PictureBox12.Left - Frame1.Left - 0) * sc, (PictureBox12.Top - Frame1.Top - 0) * sc, PictureBox12.Width * sc, PictureBox12.Height * sc)
+            labelgraphics.DrawImage(bmp_b, (PictureBox12.Left - Frame1.Left - 0) * sc, (PictureBox12.Top - Frame1.Top - 0) * sc, PictureBox12.Width * sc, PictureBox12.Height * sc)
         End If
 
 
@@ -127,13 +127,13 @@ Partial Class Form1
                 ' CheckShadow. The shadow is a gray copy one preview pixel right and sc pixels
                 ' down, then covered by the text in its own colour.
                 If Tb.AllowDrop = False Then
-                    g88.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
+                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
                 Else
                     Dim fg As Color = R.Color
                     R.Color = Color.Gray
-                    g88.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL + 1) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6 + 1 * sc, SF)
+                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL + 1) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6 + 1 * sc, SF)
                     R.Color = fg
-                    g88.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
+                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
                 End If
             End If
         Next
@@ -231,10 +231,10 @@ Partial Class Form1
                 If mode = 0 Then
                     ' In mode 1 the string is reversed, so the advance uses the width of the next
                     ' character in the reversed string.
-                    rp = g15.MeasureString(rimstr, rimf)
+                    rp = rimgraphics.MeasureString(rimstr, rimf)
                 Else
                     rimpc1 = Mid(rimprintt, x + 1, 1)
-                    rp = g15.MeasureString(rimpc1, rimf)
+                    rp = rimgraphics.MeasureString(rimpc1, rimf)
                 End If
                 Dim anglerad As Single
                 Dim sine, glyphx As Single
@@ -254,19 +254,19 @@ Partial Class Form1
                     glyphx = rimradius + glyphx
                     glyphy = rimradius - glyphy
                 End If
-                g88.ResetTransform()
+                labelgraphics.ResetTransform()
                 ' The measured width is reduced by 3.555 * sc. The advance never drops below 3.555
                 ' * sc, so narrow or empty measurements still move forward.
                 advance = rp.Width - 3.555 * sc
                 If advance < 3.555 * sc Then advance = 3.555 * sc
-                g88.TranslateTransform(glyphx + tp * sc, glyphy + tp * sc)
+                labelgraphics.TranslateTransform(glyphx + tp * sc, glyphy + tp * sc)
                 ' Small tilt that grows with glyph width. Mode 0 adds it and mode 1 subtracts it,
                 ' matching the opposite reading direction.
                 Dim tilt As Single = (rp.Width / rimd) * ((rp.Width + 156 / sc) / 2)
                 If mode = 0 Then
-                    g88.RotateTransform(sa - 90 + tilt)
+                    labelgraphics.RotateTransform(sa - 90 + tilt)
                 Else
-                    g88.RotateTransform(sa + 90 - tilt)
+                    labelgraphics.RotateTransform(sa + 90 - tilt)
                 End If
                 ' Converts the arc length advance into degrees on a circle of radius (w - 12) * sc /
                 ' 2, with 3.14 standing in for pi. Example: w = 200 and sc = 6 give a radius of
@@ -276,8 +276,8 @@ Partial Class Form1
 
                 ' Keeps sa within -90 to 270, the range the sa < 90 test above expects.
                 If sa >= 270 Then sa -= 360
-                g88.DrawString(rimstr, rimf, rimbr, 0, 0)
-                g88.ResetTransform()
+                labelgraphics.DrawString(rimstr, rimf, rimbr, 0, 0)
+                labelgraphics.ResetTransform()
                 Application.DoEvents()
                 ' Narrow letters pull the next character 0.15 degrees closer. This runs after the
                 ' advance, so it moves the following glyph, not this one.
@@ -537,9 +537,9 @@ Partial Class Form1
     End Sub
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         On Error Resume Next
-        ' finalizeit measures rim glyphs with g15, which is created here.
-        g15.Dispose()
-        g15 = PictureBox0.CreateGraphics()
+        ' finalizeit measures rim glyphs with rimgraphics, which is created here.
+        rimgraphics.Dispose()
+        rimgraphics = PictureBox0.CreateGraphics()
         PictureBox0.Refresh()
         draw_rim()
     End Sub

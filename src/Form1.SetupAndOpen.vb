@@ -18,7 +18,7 @@ Partial Friend Class Form1
         sc = 6
         SF = New StringFormat()
         pn = New Pen(Color.DarkGray, 2)
-        pb88 = New PictureBox()
+        labelbox = New PictureBox()
         ReDim arr(12, 2)
         currentcontrol = TextBox1
         currentimage = PictureBox1
@@ -608,11 +608,11 @@ Partial Friend Class Form1
         For i = 1 To t1.Length
             mString = Mid(t1, i, 1)
             If flip = 0 Then
-                szf = g15.MeasureString(mString, myFont)
+                szf = rimgraphics.MeasureString(mString, myFont)
             Else
                 nString = Mid(t1, i - 1, 1)
-                szf = g15.MeasureString(mString, myFont)
-                szf = g15.MeasureString(nString, myFont)
+                szf = rimgraphics.MeasureString(mString, myFont)
+                szf = rimgraphics.MeasureString(nString, myFont)
             End If
             ' The angle is measured clockwise from the left edge: 0 degrees lands at (0, txr), 90
             ' at (txr, 0) and 180 at (2 * txr, txr).
@@ -629,17 +629,17 @@ Partial Friend Class Form1
                 counting = txr + counting
                 pxx = txr - pxx
             End If
-            g15.ResetTransform()
+            rimgraphics.ResetTransform()
             ' Subtracting PictureBox0's Left and Top maps circle coordinates into the picture box,
             ' whose origin sits off the square when the scaled image overhangs it.
-            g15.TranslateTransform((counting - PictureBox0.Left) + x, (pxx - PictureBox0.Top) + x)
+            rimgraphics.TranslateTransform((counting - PictureBox0.Left) + x, (pxx - PictureBox0.Top) + x)
             ' Small extra turn based on glyph width. A 10-pixel glyph with w = 500 gives 10 / 500
             ' * 82 / 2 = 0.82 degrees.
             psum = szf.Width / w * (szf.Width + 72) / 2
             If flip = 0 Then
-                g15.RotateTransform((Dpast - 90) + psum)
+                rimgraphics.RotateTransform((Dpast - 90) + psum)
             Else
-                g15.RotateTransform((Dpast + 90) - psum)
+                rimgraphics.RotateTransform((Dpast + 90) - psum)
             End If
             ' The advance is the glyph width less 3.555 pixels, and never below 3.555.
             slength = szf.Width - 3.555
@@ -655,8 +655,8 @@ Partial Friend Class Form1
             If Dpast >= 270 Then
                 Dpast = Dpast - 360
             End If
-            g15.DrawString(mString, myFont, s2, 0, 0)
-            g15.ResetTransform()
+            rimgraphics.DrawString(mString, myFont, s2, 0, 0)
+            rimgraphics.ResetTransform()
             ' Lets the form repaint and handle input between characters.
             Application.DoEvents()
         Next i
@@ -681,8 +681,8 @@ Partial Friend Class Form1
         On Error Resume Next
         ' A new Graphics is taken each time. The Refresh clears any earlier rim, and blank rim
         ' text leaves it cleared.
-        g15.Dispose()
-        g15 = PictureBox0.CreateGraphics
+        rimgraphics.Dispose()
+        rimgraphics = PictureBox0.CreateGraphics
         PictureBox0.Refresh()
         If Trim(TextBox7.Text) = "" Then Exit Sub
         draw_rim()
@@ -864,7 +864,7 @@ Partial Friend Class Form1
 
     Sub openfile2()
         On Error Resume Next
-        g15.Dispose()
+        rimgraphics.Dispose()
         img2.Dispose()
         img2 = System.Drawing.Image.FromFile(sourcefile)
         img_w = img2.Width
@@ -907,7 +907,7 @@ Partial Friend Class Form1
         ComboBoxSize.SelectedIndex = 0
         ' A fresh Graphics for PictureBox0 after its size and image change; draw_rim draws through
         ' it.
-        g15 = PictureBox0.CreateGraphics()
+        rimgraphics = PictureBox0.CreateGraphics()
         GroupBox1.Enabled = True
         GroupBox3.Enabled = True
         GroupBox4.Enabled = True
@@ -971,7 +971,7 @@ Partial Friend Class Form1
         ' The label is drawn at the size its DPI gives, in the page's hundredths of an inch, so the
         ' DPI set before printing fixes the printed size: at 600 DPI a 2834-pixel image spans 4.72
         ' inches. (DrawImage at a point alone would ignore the DPI under Mono.)
-        e.Graphics.DrawImage(pb88.Image, 0, 0, pb88.Image.Width / pb88.Image.HorizontalResolution * 100, pb88.Image.Height / pb88.Image.VerticalResolution * 100)
+        e.Graphics.DrawImage(labelbox.Image, 0, 0, labelbox.Image.Width / labelbox.Image.HorizontalResolution * 100, labelbox.Image.Height / labelbox.Image.VerticalResolution * 100)
         ' The label always prints as a single page.
         e.HasMorePages = False
     End Sub
@@ -987,10 +987,10 @@ Partial Friend Class Form1
         PrintDocument1.PrinterSettings.PrinterName = PrintDialog1.PrinterSettings.PrinterName
 
 
-        ' Runs before Print; the page handler draws pb88's image.
+        ' Runs before Print; the page handler draws labelbox's image.
         finalizeit(0)
 
-        bmp88.SetResolution(sc * 100, sc * 100)
+        labelbitmap.SetResolution(sc * 100, sc * 100)
         PrintDocument1.Print()
     End Sub
 

@@ -172,8 +172,8 @@ Partial Friend Class Form1
     Private bmp6 As Bitmap
     Private bmp11 As Bitmap
     Private bmp12 As Bitmap
-    Private g15 As Graphics
-    Private g88 As Graphics
+    Private rimgraphics As Graphics
+    Private labelgraphics As Graphics
     Private pn As System.Drawing.Pen
     Private r As Single
     Private img2 As Image
@@ -187,7 +187,7 @@ Partial Friend Class Form1
     Private pictsize12_val As String
     Private SF As StringFormat
     Private shortmethod As Integer
-    Private pb88 As PictureBox
+    Private labelbox As PictureBox
     Private br As SolidBrush
     Private sourcefile As String
     Private templatefile As String

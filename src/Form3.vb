@@ -1,5 +1,5 @@
 ''' <summary>
-''' Preview window. Shows the label that finalizeit rendered into bmp88, fitted to the window, or
+''' Preview window. Shows the label that finalizeit rendered into labelbitmap, fitted to the window, or
 ''' pixel for pixel with scroll bars when 'Display Full Detail' is checked.
 ''' </summary>
 Public Class Form3
@@ -10,8 +10,8 @@ Public Class Form3
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        ' A copy, so a later render that disposes bmp88 leaves this window's picture intact.
-        PictureBox1.Image = New Bitmap(bmp88)
+        ' A copy, so a later render that disposes labelbitmap leaves this window's picture intact.
+        PictureBox1.Image = New Bitmap(labelbitmap)
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged

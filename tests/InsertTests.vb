@@ -35,7 +35,7 @@ Public Class InsertTests
             ' The saved label blends the text with the background as the screen does, once.
             f.finalizeit(0)
             Dim redness As Func(Of IEnumerable(Of Integer), Integer) = Function(found) found.Max(Function(c) Color.FromArgb(c).R - CInt(Color.FromArgb(c).G))
-            Dim label As Bitmap = bmp88.Clone(New Rectangle(0, 0, f.PictureBox1.Right * 6, f.PictureBox1.Bottom * 6), bmp88.PixelFormat)
+            Dim label As Bitmap = labelbitmap.Clone(New Rectangle(0, 0, f.PictureBox1.Right * 6, f.PictureBox1.Bottom * 6), labelbitmap.PixelFormat)
             Assert.InRange(redness(Pixels(label)), redness(Pixels(f.PictureBox1.Image)) - 20, redness(Pixels(f.PictureBox1.Image)) + 20)
             f.Opaque1.SelectedIndex = 0
             f.CheckShadow.Checked = True
@@ -68,7 +68,7 @@ Public Class InsertTests
             Assert.Equal(100, f.PictureBox11.Width)
             ' The logo in place stays in the label, and Cancel in Select File keeps it.
             f.finalizeit(0)
-            Assert.Equal(Color.Black.ToArgb(), bmp88.GetPixel(95 * 6, 70 * 6).ToArgb())
+            Assert.Equal(Color.Black.ToArgb(), labelbitmap.GetPixel(95 * 6, 70 * 6).ToArgb())
             Using New Dialogs("Cancel")
                 f.ButtonPict11.PerformClick()
             End Using
@@ -82,8 +82,8 @@ Public Class InsertTests
             AssertShowsBackground(f, f.PictureBox11)
             ' In the saved label too: the background where the logo is white, black in its mark.
             f.finalizeit(0)
-            Assert.NotEqual(Color.White.ToArgb(), bmp88.GetPixel(55 * 6, 55 * 6).ToArgb())
-            Assert.Equal(Color.Black.ToArgb(), bmp88.GetPixel(95 * 6, 70 * 6).ToArgb())
+            Assert.NotEqual(Color.White.ToArgb(), labelbitmap.GetPixel(55 * 6, 55 * 6).ToArgb())
+            Assert.Equal(Color.Black.ToArgb(), labelbitmap.GetPixel(95 * 6, 70 * 6).ToArgb())
             ' Insert/Update takes the size just typed.
             f.TextPictSize11.Text = "0.5"
             f.ButtonPict12.PerformClick()
@@ -100,7 +100,7 @@ Public Class InsertTests
             f.Button4.PerformClick()
             f.finalizeit(0)
             ' From 12:00 clockwise: white letters along the top rim, none in the middle.
-            Dim b As Bitmap = bmp88
+            Dim b As Bitmap = labelbitmap
             Assert.True(Enumerable.Range(1400, 600).Any(Function(x) Enumerable.Range(0, 200).Any(Function(y) b.GetPixel(x, y).ToArgb() = Color.White.ToArgb())))
             Assert.False(Enumerable.Range(1000, 800).Any(Function(x) b.GetPixel(x, 1417).ToArgb() = Color.White.ToArgb()))
         End Using
