@@ -416,8 +416,8 @@ Partial Class Form1
     ''' </summary>
     Private Sub pict_update()
         On Error Resume Next
-        Dim b As String
-        Dim clk As Integer
+        Dim pictfile As String
+        Dim pictw As Integer
         Dim vY, vX As Single
         ' Text boxes are raised above both logos, and the other logo is then raised above this
         ' one.
@@ -441,25 +441,25 @@ Partial Class Form1
             End If
         End If
         nochange = 0
-        b = currentimage.Tag
-        If b = "" Then Exit Sub
+        pictfile = currentimage.Tag
+        If pictfile = "" Then Exit Sub
         If currentimage.Name = "PictureBox11" Then
             ' Appending "x" guarantees a second part. Example: "2" gives width factor 2 and height
             ' -1, so the height then follows the aspect ratio.
-            Dim SU As String = TextPictSize11.Text & "x"
-            Dim PS As String() = SU.Split("x")
-            If Val(PS(0)) = 0 Then vX = 1.0 Else vX = Val(PS(0))
-            If Val(PS(1)) = 0 Then vY = -1 Else vY = Val(PS(1))
+            Dim sizetext As String = TextPictSize11.Text & "x"
+            Dim sizeparts As String() = sizetext.Split("x")
+            If Val(sizeparts(0)) = 0 Then vX = 1.0 Else vX = Val(sizeparts(0))
+            If Val(sizeparts(1)) = 0 Then vY = -1 Else vY = Val(sizeparts(1))
             Dim lastbmp As Bitmap = bmp_a
-            bmp_a = New Bitmap(b)
+            bmp_a = New Bitmap(pictfile)
             Dim resn As Integer = bmp_a.HorizontalResolution
             If resn = 0 Then resn = 100
             ' Preview size is pixels / dpi * 100 * factor. Example: 300 px at 300 dpi with factor
             ' 1 gives 100. A resolution of 0 is read as 100 dpi.
-            clk = bmp_a.Width / resn * 100 * vX
-            Dim clk1 As Integer = bmp_a.Height / resn * 100 * vY
+            pictw = bmp_a.Width / resn * 100 * vX
+            Dim picth As Integer = bmp_a.Height / resn * 100 * vY
             ' With vY = -1 the height term is negative, so only the width limits apply.
-            If clk > 500 Or clk1 > 500 Or (clk1 + clk > 750) Then
+            If pictw > 500 Or picth > 500 Or (picth + pictw > 750) Then
                 MsgBox("Insert Graphcis is too large.  Please set Size to a lower value. ")
                 bmp_a.Dispose()
                 ' The picture in place stays, on screen and in the label.
@@ -483,12 +483,12 @@ Partial Class Form1
             ' The size setting is stored only after the image loaded and passed the limits.
             pictsize11_val = TextPictSize11.Text
         ElseIf currentimage.Name = "PictureBox12" Then
-            Dim SU As String = TextPictSize11.Text & "x"
-            Dim PS As String() = SU.Split("x")
-            If Val(PS(0)) = 0 Then vX = 1.0 Else vX = Val(PS(0))
-            If Val(PS(1)) = 0 Then vY = -1 Else vY = Val(PS(1))
+            Dim sizetext As String = TextPictSize11.Text & "x"
+            Dim sizeparts As String() = sizetext.Split("x")
+            If Val(sizeparts(0)) = 0 Then vX = 1.0 Else vX = Val(sizeparts(0))
+            If Val(sizeparts(1)) = 0 Then vY = -1 Else vY = Val(sizeparts(1))
             Dim lastbmp As Bitmap = bmp_b
-            bmp_b = New Bitmap(b)
+            bmp_b = New Bitmap(pictfile)
             Dim resn As Integer = bmp_b.HorizontalResolution
             If resn = 0 Then resn = 100
             If bmp_b.Width / resn * 100 * vX > 300 Or bmp_b.Height / resn * 100 * vY > 300 Then

@@ -521,7 +521,7 @@ Partial Friend Class Form1
         Dim Dpast As Single
         Dim psum As Single
         Dim pi As Single = 3.14
-        Dim po, px, pxx, counting As Single
+        Dim anglerad, sine, glyphy, glyphx As Single
         Dim t1 As String
         ' Indexes 0-11 draw the text forward with a 6-pixel inset. Indexes 12-23 draw it reversed
         ' and turned the other way, with an 18-pixel inset.
@@ -616,23 +616,23 @@ Partial Friend Class Form1
             End If
             ' The angle is measured clockwise from the left edge: 0 degrees lands at (0, txr), 90
             ' at (txr, 0) and 180 at (2 * txr, txr).
-            po = (Dpast * pi) / 180
-            px = Math.Sin(po)
-            pxx = txr * px
+            anglerad = (Dpast * pi) / 180
+            sine = Math.Sin(anglerad)
+            glyphy = txr * sine
             ' The root gives txr times the absolute cosine, so the branch below picks the left
             ' half up to 90 degrees and the right half beyond it.
-            counting = System.Math.Sqrt((txr * txr) - (pxx * pxx))
+            glyphx = System.Math.Sqrt((txr * txr) - (glyphy * glyphy))
             If Dpast <= 90 Then
-                counting = txr - counting
-                pxx = txr - pxx
+                glyphx = txr - glyphx
+                glyphy = txr - glyphy
             ElseIf Dpast > 90 Then
-                counting = txr + counting
-                pxx = txr - pxx
+                glyphx = txr + glyphx
+                glyphy = txr - glyphy
             End If
             rimgraphics.ResetTransform()
             ' Subtracting PictureBox0's Left and Top maps circle coordinates into the picture box,
             ' whose origin sits off the square when the scaled image overhangs it.
-            rimgraphics.TranslateTransform((counting - PictureBox0.Left) + x, (pxx - PictureBox0.Top) + x)
+            rimgraphics.TranslateTransform((glyphx - PictureBox0.Left) + x, (glyphy - PictureBox0.Top) + x)
             ' Small extra turn based on glyph width. A 10-pixel glyph with w = 500 gives 10 / 500
             ' * 82 / 2 = 0.82 degrees.
             psum = szf.Width / w * (szf.Width + 72) / 2
