@@ -64,7 +64,7 @@ Partial Friend Class Form1
             ' This converts the box's form position into pixel coordinates on the disc image by
             ' removing the Frame1 and PictureBox0 offsets. For example, Left 150 with Frame1.Left
             ' 20 and PictureBox0.Left 10 reads source x 120.
-            Dim srcrect As New Rectangle(currentimage.Left - PictureBox0.Left - Frame1.Left - 0, currentimage.Top - PictureBox0.Top - Frame1.Top - 0, currentimage.Width, currentimage.Height)
+            Dim srcrect As New Rectangle(currentimage.Left - PictureBox0.Left - Frame1.Left, currentimage.Top - PictureBox0.Top - Frame1.Top, currentimage.Width, currentimage.Height)
             Dim destrect As New Rectangle(0, 0, currentimage.Width, currentimage.Height)
             G.DrawImage(PictureBox0.Image, destrect, srcrect, GraphicsUnit.Pixel)
         End If
@@ -190,7 +190,7 @@ Partial Friend Class Form1
             bmp11 = New Bitmap(PictureBox11.Width, PictureBox11.Height)
             PictureBox11.Image = bmp11
             Dim G As Graphics = Graphics.FromImage(bmp11)
-            Dim srcrect As New Rectangle(PictureBox11.Left - PictureBox0.Left - Frame1.Left - 0, PictureBox11.Top - PictureBox0.Top - Frame1.Top - 0, PictureBox11.Width, PictureBox11.Height)
+            Dim srcrect As New Rectangle(PictureBox11.Left - PictureBox0.Left - Frame1.Left, PictureBox11.Top - PictureBox0.Top - Frame1.Top, PictureBox11.Width, PictureBox11.Height)
             Dim destrect As New Rectangle(0, 0, PictureBox11.Width, PictureBox11.Height)
             G.DrawImage(PictureBox0.Image, destrect, srcrect, GraphicsUnit.Pixel)
             ' Values 0 to 3 make White, Black, Red or Blue see-through. Any other value overlays

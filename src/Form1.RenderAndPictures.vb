@@ -12,18 +12,18 @@ Partial Class Form1
         ' A failing step is skipped and drawing goes on, so one bad layer leaves a gap instead of
         ' stopping the render.
         On Error Resume Next
-        Dim img2CR, CR1 As Rectangle
+        Dim srcrect, destrect As Rectangle
         Dim x As Integer
         Dim Ctrl As Control
         Dim Tb As TextBox
-        Dim icalgW, icalgH, icalgT, icalgL As Integer
+        Dim cropw, croph, offsety, offsetx As Integer
         ' The previous output bitmap and graphics are released before new ones replace them.
         labelbitmap.Dispose()
         labelgraphics.Dispose()
         ' A background scrolled past the frame gives a positive crop offset. Example: Left = -40
         ' gives 40, which is then divided by the zoom percent.
-        If PictureBox0.Left > 0 Then icalgL = 0 Else icalgL = 0 - PictureBox0.Left
-        If PictureBox0.Top > 0 Then icalgT = 0 Else icalgT = 0 - PictureBox0.Top
+        If PictureBox0.Left > 0 Then offsetx = 0 Else offsetx = 0 - PictureBox0.Left
+        If PictureBox0.Top > 0 Then offsety = 0 Else offsety = 0 - PictureBox0.Top
         If sc = 6.0 Then
             If ty = 0 Then labelbitmap = New Bitmap(2834, 2834, PixelFormat.Format24bppRgb) Else labelbitmap = New Bitmap(2870, 2870, PixelFormat.Format24bppRgb)
         Else
@@ -33,15 +33,15 @@ Partial Class Form1
         labelgraphics = Graphics.FromImage(labelbitmap)
         If sc = 6.0 Then
             If ty = 0 Then
-                CR1 = New Rectangle(0, 0, 2834, 2834)
+                destrect = New Rectangle(0, 0, 2834, 2834)
             Else
-                CR1 = New Rectangle(0, 0, 2870, 2870)
+                destrect = New Rectangle(0, 0, 2870, 2870)
             End If
         Else
             If ty = 0 Then
-                CR1 = New Rectangle(0, 0, 1417, 1417)
+                destrect = New Rectangle(0, 0, 1417, 1417)
             Else
-                CR1 = New Rectangle(0, 0, 1435, 1435)
+                destrect = New Rectangle(0, 0, 1435, 1435)
             End If
         End If
         If CDbl(ComboBoxSize.Text) = mmin Then
@@ -49,24 +49,24 @@ Partial Class Form1
             ' This reduces to w * 100 / zoom source pixels, so img_w cancels out. Example: w = 200
             ' at 200 percent takes 100 source pixels. At the minimum zoom the factor is acc_min,
             ' not the value shown.
-            icalgW = w / (img_w * acc_min / 100) * img_w
-            icalgH = w / (img_h * acc_min / 100) * img_h
+            cropw = w / (img_w * acc_min / 100) * img_w
+            croph = w / (img_h * acc_min / 100) * img_h
 
         Else
-            icalgW = w / (img_w * CDbl(ComboBoxSize.Text) / 100) * img_w
-            icalgH = w / (img_h * CDbl(ComboBoxSize.Text) / 100) * img_h
+            cropw = w / (img_w * CDbl(ComboBoxSize.Text) / 100) * img_w
+            croph = w / (img_h * CDbl(ComboBoxSize.Text) / 100) * img_h
 
         End If
-        img2CR = New Rectangle(icalgL / CDbl(ComboBoxSize.Text) * 100, icalgT / CDbl(ComboBoxSize.Text) * 100, icalgW + 0, icalgH + 0)
-        labelgraphics.DrawImage(img2, CR1, img2CR, GraphicsUnit.Pixel)
+        srcrect = New Rectangle(offsetx / CDbl(ComboBoxSize.Text) * 100, offsety / CDbl(ComboBoxSize.Text) * 100, cropw, croph)
+        labelgraphics.DrawImage(img2, destrect, srcrect, GraphicsUnit.Pixel)
 
 
         If PictureBox11.Tag <> "" Then
-            labelgraphics.DrawImage(bmp_a, (PictureBox11.Left - Frame1.Left - 0) * sc, (PictureBox11.Top - Frame1.Top - 0) * sc, PictureBox11.Width * sc, PictureBox11.Height * sc)
+            labelgraphics.DrawImage(bmp_a, (PictureBox11.Left - Frame1.Left) * sc, (PictureBox11.Top - Frame1.Top) * sc, PictureBox11.Width * sc, PictureBox11.Height * sc)
         End If
 
         If PictureBox12.Tag <> "" Then
-            labelgraphics.DrawImage(bmp_b, (PictureBox12.Left - Frame1.Left - 0) * sc, (PictureBox12.Top - Frame1.Top - 0) * sc, PictureBox12.Width * sc, PictureBox12.Height * sc)
+            labelgraphics.DrawImage(bmp_b, (PictureBox12.Left - Frame1.Left) * sc, (PictureBox12.Top - Frame1.Top) * sc, PictureBox12.Width * sc, PictureBox12.Height * sc)
         End If
 
 
@@ -111,29 +111,29 @@ Partial Class Form1
                 If Bold1 = True And Italic1 = True Then F = New Font(namef, sizef * sc, FontStyle.Bold Or FontStyle.Italic)
                 If Tb.TextAlign = HorizontalAlignment.Center Then
                     SF.Alignment = StringAlignment.Center
-                    ' icalgL is reused here as the horizontal anchor that the alignment in SF is
+                    ' offsetx is reused here as the horizontal anchor that the alignment in SF is
                     ' measured from.
-                    icalgL = Ctrl.Width / 2
+                    offsetx = Ctrl.Width / 2
                 ElseIf Tb.TextAlign = HorizontalAlignment.Right Then
                     SF.Alignment = StringAlignment.Far
-                    icalgL = Ctrl.Width
+                    offsetx = Ctrl.Width
                 Else
                     SF.Alignment = StringAlignment.Near
-                    icalgL = 0
+                    offsetx = 0
                 End If
                 ' Stores into the row of currentitem, not of the line being drawn.
-                arr(currentitem, 2) = icalgL
+                arr(currentitem, 2) = offsetx
                 ' AllowDrop carries the shadow setting, as the radio handler reads it into
                 ' CheckShadow. The shadow is a gray copy one preview pixel right and sc pixels
                 ' down, then covered by the text in its own colour.
                 If Tb.AllowDrop = False Then
-                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
+                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + offsetx) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
                 Else
                     Dim fg As Color = R.Color
                     R.Color = Color.Gray
-                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL + 1) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6 + 1 * sc, SF)
+                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + offsetx + 1) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6 + 1 * sc, SF)
                     R.Color = fg
-                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + icalgL) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
+                    labelgraphics.DrawString(Tb.Text, F, R, (Ctrl.Left - Frame1.Left + offsetx) * sc - 6, (Ctrl.Top - Frame1.Top) * sc - 6, SF)
                 End If
             End If
         Next
