@@ -307,16 +307,16 @@ Partial Friend Class Form1
             Dim myEncoder As System.Drawing.Imaging.Encoder
 
             ' Save the bitmap to a JPEG file with the quality level.
-            Dim myEncoderParameter123 As System.Drawing.Imaging.EncoderParameter
-            Dim myEncoderParameter123Value As Long
+            Dim myEncoderParameter As System.Drawing.Imaging.EncoderParameter
+            Dim quality As Long
 
             ' JPEG quality is on a 0 to 100 scale. It is held as Long to match the
             ' EncoderParameter overload the Quality encoder takes.
-            myEncoderParameter123Value = 75
+            quality = 75
             myEncoder = System.Drawing.Imaging.Encoder.Quality
             myEncoderParameters = New System.Drawing.Imaging.EncoderParameters(1)
-            myEncoderParameter123 = New System.Drawing.Imaging.EncoderParameter(myEncoder, myEncoderParameter123Value)
-            myEncoderParameters.Param(0) = myEncoderParameter123
+            myEncoderParameter = New System.Drawing.Imaging.EncoderParameter(myEncoder, quality)
+            myEncoderParameters.Param(0) = myEncoderParameter
 
             labelbox.Image.Save(SaveFileDialog1.FileName, myImageCodecInfo, myEncoderParameters)
         End If

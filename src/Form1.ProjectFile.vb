@@ -6,7 +6,6 @@ Partial Friend Class Form1
 
     Private Sub opentemplate()
         On Error Resume Next
-        Dim F As String
         Dim fnt As System.Drawing.Font
         Dim fn As String
         Dim fstemplate As FileStream
@@ -19,11 +18,9 @@ Partial Friend Class Form1
         Dim TBox As TextBox
         Dim PBox As PictureBox
 
-        F = templatefile
-
         ' Any failing line below is skipped and loading goes on, so a short or malformed template
         ' leaves the affected controls at their previous values.
-        fstemplate = New FileStream(F, FileMode.Open)
+        fstemplate = New FileStream(templatefile, FileMode.Open)
         Dim wmreader As StreamReader = New StreamReader(fstemplate)
 
         ' The template is always eleven lines: disc image, six text blocks, two pictures, rim

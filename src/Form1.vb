@@ -133,7 +133,7 @@ Partial Friend Class Form1
         System.Windows.Forms.Application.Run(New Form1)
     End Sub
 
-#Region "Private Veriables"
+#Region "Private Variables"
 
     ''' <summary>
     ''' Dim at class level makes these fields Private. Like every field in this region, they start
